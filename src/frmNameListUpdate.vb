@@ -1,0 +1,54 @@
+Option Strict On
+Option Explicit On
+
+Imports EturanKanri.ModCommonLogic
+Imports EturanKanri.ModConstant
+
+Partial Public Class frm名簿データ個別更新
+    Inherits EturanKanri.frmベース
+
+    '申請一覧画面から渡されたデータ
+    Friend 表示対象申請日 As String
+    ''' <summary>
+    ''' Friend, so other code in the assembly can set the date and this serial number before the
+    ''' form is shown. Both are kept as strings, as received.
+    ''' </summary>
+    Friend 表示対象申請連番 As String
+
+    ''' <summary>処理実行したか？</summary>
+    Friend 処理実行 As Boolean
+
+    ''' <summary>
+    ''' Every control below is declared WithEvents, so any handler bound with a Handles clause to
+    ''' one of them depends on this field. Renaming the field or dropping WithEvents breaks that
+    ''' binding. Assigning a different control to the field moves those handlers to the new control.
+    ''' </summary>
+    Friend WithEvents cmd更新 As System.Windows.Forms.Button
+    Friend WithEvents cmd戻る As System.Windows.Forms.Button
+    Friend WithEvents txt氏名漢字 As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents cmd照合 As System.Windows.Forms.Button
+    Friend WithEvents txt氏名カナ As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txt世帯コード As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents lbl性別 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents txt選管異動日１ As System.Windows.Forms.TextBox
+    Friend WithEvents chkDV As System.Windows.Forms.CheckBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents txt転出異動日 As System.Windows.Forms.TextBox
+    Friend WithEvents txt選管異動日２ As System.Windows.Forms.TextBox
+    Friend WithEvents txt住基異動日 As System.Windows.Forms.TextBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+
+End Class
