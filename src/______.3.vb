@@ -13,6 +13,7 @@ Public Class frm表示範囲選択
     'モジュールレベル変数
     Private mstr選択状態 As String = "1"
     Private mobj項目名管理 As C項目名管理
+    Private 対象学会ＣＤ配列() As String
 
     'コントロール配列内での列順列挙体
     Private Enum col
@@ -90,7 +91,7 @@ Public Class frm表示範囲選択
         ' The item-name object is created per load and released after the list is filled.
         mobj項目名管理 = New C項目名管理()
 
-        Call 一覧クリア(Me.elt表示範囲, col.[一項目列数])
+        Call 一覧クリア(Me.elt表示範囲, Me.elt表示範囲.MaxRows, col.[一項目列数])
         strDB名 = ""
         '選択種別に応じた項目名種別を設定
         Select Case str閲覧範囲選択区分
@@ -160,7 +161,7 @@ Public Class frm表示範囲選択
                 Else
                     intRow = intRow + 1
                 End If
-                objst = mobj項目名管理.項目名取得(intCnt)
+                objst = mobj項目名管理.項目名(intCnt)
                 Me.elt表示範囲.Item(intCol + col.範囲CD, intRow).Value = objst.キー１
                 Me.elt表示範囲.Item(intCol + col.選択状態, intRow).Text = ""  '初期化
                 If IsNothing(obj閲覧範囲情報) = False Then

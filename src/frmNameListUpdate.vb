@@ -7,17 +7,6 @@ Imports EturanKanri.ModConstant
 Partial Public Class frm名簿データ個別更新
     Inherits EturanKanri.frmベース
 
-    '申請一覧画面から渡されたデータ
-    Friend 表示対象申請日 As String
-    ''' <summary>
-    ''' Friend, so other code in the assembly can set the date and this serial number before the
-    ''' form is shown. Both are kept as strings, as received.
-    ''' </summary>
-    Friend 表示対象申請連番 As String
-
-    ''' <summary>処理実行したか？</summary>
-    Friend 処理実行 As Boolean
-
     ''' <summary>
     ''' Every control below is declared WithEvents, so any handler bound with a Handles clause to
     ''' one of them depends on this field. Renaming the field or dropping WithEvents breaks that

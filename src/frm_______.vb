@@ -95,7 +95,7 @@ Public Class frmレイアウト設定
             'レイアウト情報の更新・削除
             '==================================================
             If gobjユーザー.IsＤＢ更新可 AndAlso elt設定.MaxRows >= 1 Then
-                elt設定.EditType = EditType.OverWrite
+                elt設定.EditType = GrapeCity.Win.ElTabelle.EditType.OverWrite
                 cmd登録.Enabled = True
             End If
 
@@ -197,7 +197,7 @@ Public Class frmレイアウト設定
 
                     '一覧データ設定
                     For intRow As Integer = 0 To .レイアウト件数 - 1
-                        With .レイアウトデータ(intRow)
+                        With .レイアウト(intRow)
                             elt設定(col.項目CD, intRow).Value = .項目CD
                             elt設定(col.項目名, intRow).Value = .項目名
                             elt設定(col.表示項目名, intRow).Value = .表示項目名

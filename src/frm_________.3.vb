@@ -8,12 +8,6 @@ Partial Public Class frm名簿データ個別更新
 
     End Sub
 
-    '*** デフォルト値
-
-    Public Property 表示対象申請日 As String = ""
-    Public Property 表示対象申請連番 As String = ""
-    Public Property 処理実行 As Boolean = False
-
     Private Sub frm名簿データ個別更新_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
 
         If e.KeyCode = Keys.ControlKey Then

@@ -166,29 +166,4 @@ Partial Public Class frm名簿データ個別更新
 
     End Function
 
-    Private Enum col As Integer
-        閲覧者氏名 = 0
-        閲覧者住所 = 1
-        非表示_閲覧者連番 = 2
-    End Enum
-
-
-    ''' <summary>
-    ''' 現在の処理状態を示す列挙体
-    ''' </summary>
-    Friend Enum 処理状態enum As Integer
-        初期表示 = 0    'メニューから最初に遷移した状態
-        更新 = 1
-        補正登録 = 2
-        参照 = 3
-    End Enum
-
-    ''' <summary>
-    ''' 画面の状態を示す列挙体
-    ''' </summary>
-    Friend Enum 画面状態enum As Integer
-        参照 = 0
-        閲覧者追加のみ = 1
-    End Enum
-
 End Class

@@ -2,6 +2,9 @@ Imports System.Runtime.InteropServices
 Imports System.Text
 
 Module mdlAPI
+    ' KERNEL32.DLL は Mono では読み込めないため、下の Declare は Windows でだけ有効です。
+    ' それ以外では stubs の KERNEL32 モジュール(同じ名前と引数)が呼ばれます。
+#If WINDOWS Then
     Public Declare Auto Function GetPrivateProfileString Lib "KERNEL32.DLL" _
         (ByVal lpAppName As String, _
          ByVal lpKeyName As String, _
@@ -39,5 +42,5 @@ Module mdlAPI
         ByVal lpFileName As String) As Integer
 
     Public Declare Auto Function GetLastError Lib "KERNEL32.DLL" () As Integer
-
+#End If
 End Module

@@ -1,0 +1,65 @@
+''' <summary>
+''' メインメニュー。ログイン後に表示し、各画面をモーダルで開きます。閉じると Sub Main に戻ります。
+''' </summary>
+Public Class frmメインメニュー
+
+    Friend Sub New()
+
+        ' この呼び出しは、Windows フォーム デザイナで必要です。
+        InitializeComponent()
+
+    End Sub
+
+    ''' <summary>
+    ''' 画面をモーダルで表示し、閉じたら破棄します。
+    ''' </summary>
+    Private Sub 画面表示(ByVal frm画面 As System.Windows.Forms.Form)
+
+        With frm画面
+            .ShowDialog(Me)
+            .Dispose()
+        End With
+
+    End Sub
+
+    Private Sub cmd申出一覧_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd申出一覧.Click
+        Call 画面表示(New frm申出一覧)
+    End Sub
+
+    Private Sub cmd使用者閲覧詳細ログ_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd使用者閲覧詳細ログ.Click
+        Call 画面表示(New frm使用者閲覧詳細ログ)
+    End Sub
+
+    Private Sub cmd名簿データ参照_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd名簿データ参照.Click
+        Call 画面表示(New frm名簿データ参照)
+    End Sub
+
+    Private Sub cmd名簿データ個別更新_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd名簿データ個別更新.Click
+        Call 画面表示(New frm名簿データ個別更新)
+    End Sub
+
+    Private Sub cmd名簿データ一括更新_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd名簿データ一括更新.Click
+        Call 画面表示(New frm名簿データ一括更新)
+    End Sub
+
+    Private Sub cmd名簿データ削除_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd名簿データ削除.Click
+        Call 画面表示(New frm名簿データ削除)
+    End Sub
+
+    Private Sub cmd名簿登録日変更_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd名簿登録日変更.Click
+        Call 画面表示(New frm名簿登録日変更)
+    End Sub
+
+    Private Sub cmd項目名登録_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd項目名登録.Click
+        Call 画面表示(New frm項目名登録)
+    End Sub
+
+    Private Sub cmdレイアウト設定_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdレイアウト設定.Click
+        Call 画面表示(New frmレイアウト設定)
+    End Sub
+
+    Private Sub cmd終了_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd終了.Click
+        Me.Close()
+    End Sub
+
+End Class

@@ -1,0 +1,21 @@
+#!/usr/bin/env bash
+# Installs what is missing (Debian packages), starts PostgreSQL, sets up the database, builds the
+# program and its tests, and runs the tests under Xvfb with Mono.
+set -euo pipefail
+cd "$(dirname "$0")/.."
+need=""
+command -v mono >/dev/null || need="$need mono-devel"
+[ -e /usr/lib/mono/4.5/System.Windows.Forms.dll ] || need="$need libmono-system-windows-forms4.0-cil"
+command -v xvfb-run >/dev/null || need="$need xvfb xauth"
+fc-list 2>/dev/null | grep -qi ipagothic || need="$need fonts-ipafont-gothic"
+[ -x /usr/lib/postgresql/15/bin/postgres ] || need="$need postgresql"
+if [ -n "$need" ]; then
+  apt-get update -qq
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
+fi
+pg_ctlcluster 15 main start 2>/dev/null || true
+bash src/db/setup.sh
+dotnet build tests/EturanKanri.Tests.vbproj -nologo -v q
+export MONO_IOMAP=all
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+xvfb-run -a mono "$runner" tests/bin/Debug/net48/EturanKanri.Tests.dll -noshadow -parallel none

@@ -1,0 +1,26 @@
+''' <summary>
+''' テストの前提: Sub Main と同じく eturan.ini を読み、データベースを開きます（一度だけ）。
+''' データベースは tests/run.sh が src/db/setup.sh で作り直したものです。
+''' </summary>
+Friend Module テスト環境
+
+    Friend Sub 準備()
+        If gobjDB IsNot Nothing Then Exit Sub
+        gobjIni情報 = New CIni情報
+        Assert.True(gobjIni情報.取得(), gobjIni情報.エラー内容)
+        gobjDB = New CDB
+        With gobjDB
+            .ConServer = gobjIni情報.DB_Server
+            .ConDatabase = gobjIni情報.DB_Database
+            .ConUserID = gobjIni情報.DB_User
+            .ConPassword = gobjIni情報.DB_Password
+            Assert.True(.OpenDataBase(), .エラー内容)
+        End With
+    End Sub
+
+    ''' <summary>テスト用にSQLを実行します（テストデータの準備と後始末）。</summary>
+    Friend Sub SQL(ByVal strSQL As String)
+        Assert.True(gobjDB.DbExecute(strSQL), gobjDB.エラー内容)
+    End Sub
+
+End Module
