@@ -58,6 +58,50 @@ Public Class frmメインメニュー
         Call 画面表示(New frmレイアウト設定)
     End Sub
 
+    Private Sub cmdホストデータ取込_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdホストデータ取込.Click
+        Call 画面表示(New frmホストデータ取込)
+    End Sub
+
+    Private Sub cmd期日前投票システム取込_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd期日前投票システム取込.Click
+        Call 取込プログラム実行(gobjIni情報.Import_EXE_Kijitsu, "期日前投票システム")
+    End Sub
+
+    Private Sub cmd名簿管理システム取込_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd名簿管理システム取込.Click
+        Call 取込プログラム実行(gobjIni情報.Import_EXE_MeiboKanri, "名簿管理システム")
+    End Sub
+
+    ''' <summary>
+    ''' 外部の取込プログラム（eturan.ini [Import] のEXE）を実行し、終わるのを待って結果を表示します。
+    ''' </summary>
+    Private Sub 取込プログラム実行(ByVal strEXE As String, ByVal strシステム名 As String)
+
+        Dim strメッセージ As String = ""
+        Dim blnOK As Boolean
+
+        Me.Cursor = Cursors.WaitCursor
+        blnOK = ＥＸＥ実行(strEXE, "", strメッセージ)
+        Me.Cursor = Cursors.Default
+
+        If blnOK Then
+            メッセージ表示_情報(strシステム名 & "からの取込が終了しました。", "")
+        Else
+            メッセージ表示_エラー(メッセージ編集(strシステム名 & "の取込プログラムを実行できませんでした。", strメッセージ), "")
+        End If
+
+    End Sub
+
+    Private Sub cmd帳票_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd帳票.Click
+        Call 画面表示(New frm帳票)
+    End Sub
+
+    Private Sub cmd詳細設定_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd詳細設定.Click
+        Call 画面表示(New frm詳細設定)
+    End Sub
+
+    Private Sub cmd取込設定_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd取込設定.Click
+        Call 画面表示(New frm取込設定)
+    End Sub
+
     Private Sub cmd終了_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd終了.Click
         Me.Close()
     End Sub
