@@ -16,6 +16,6 @@ fi
 pg_ctlcluster 15 main start 2>/dev/null || true
 bash src/db/setup.sh
 dotnet build tests/EturanKanri.Tests.vbproj -nologo -v q
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=ja_JP.UTF-8
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 xvfb-run -a mono "$runner" tests/bin/Debug/net48/EturanKanri.Tests.dll -noshadow -parallel none
