@@ -38,7 +38,7 @@ Public Class frm表示範囲選択
         Me.Cursor = Cursors.WaitCursor
 
         '表示範囲一覧のクリア
-        Call 一覧クリア(Me.elt表示範囲, 0, -1)
+        Call 一覧クリア(Me.elt表示範囲, Me.elt表示範囲.MaxRows, -1)
 
         '閲覧する台帳範囲エリアにデータを表示
         Call 表示範囲設定表示(Me.閲覧範囲選択区分, Me.閲覧範囲情報)
