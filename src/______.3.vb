@@ -91,7 +91,7 @@ Public Class frm表示範囲選択
         ' The item-name object is created per load and released after the list is filled.
         mobj項目名管理 = New C項目名管理()
 
-        Call 一覧クリア(Me.elt表示範囲, col.[一項目列数])
+        Call 一覧クリア(Me.elt表示範囲, Me.elt表示範囲.MaxRows, col.[一項目列数])
         strDB名 = ""
         '選択種別に応じた項目名種別を設定
         Select Case str閲覧範囲選択区分
