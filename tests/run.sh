@@ -18,4 +18,7 @@ bash src/db/setup.sh
 dotnet build tests/EturanKanri.Tests.vbproj -nologo -v q
 export MONO_IOMAP=all
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
-xvfb-run -a mono "$runner" tests/bin/Debug/net48/EturanKanri.Tests.dll -noshadow -parallel none
+# From the tests' build folder, as start.sh runs the program from its own: the ini's relative
+# folders (BackupFolder .\db\ and the like) are taken from the current directory.
+cd tests/bin/Debug/net48
+xvfb-run -a mono "$runner" EturanKanri.Tests.dll -noshadow -parallel none

@@ -1,0 +1,218 @@
+Imports System.IO
+Imports System.Reflection
+
+''' <summary>
+''' ホストデータ取込（frmホストデータ取込 の取込と台帳ＤＢ登録）と名簿データ削除（C選挙人台帳管理 →
+''' C名簿管理 → CＤＢ復元）。ホストデータファイルは tests/ホストデータ（Shift-JIS）にあります。
+''' </summary>
+Public Class ホストデータ取込Tests
+
+    Private ReadOnly mstrログフォルダ As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Log")
+
+    Public Sub New()
+        テスト環境.準備()
+        'ログは取込ごとの新しいファイルだけを見る
+        If Directory.Exists(mstrログフォルダ) Then Directory.Delete(mstrログフォルダ, True)
+    End Sub
+
+    ''' <summary>取込画面を開き（Load で登録区分が入る）、取込と台帳ＤＢ登録を呼べるようにします。</summary>
+    Private Shared Function 取込画面() As frmホストデータ取込
+        Dim frm As New frmホストデータ取込
+        frm.Show()
+        Return frm
+    End Function
+
+    ''' <summary>取込画面の非公開の処理（ホストデータ取込 / 台帳ＤＢ登録）を呼びます。</summary>
+    Private Shared Function 実行(ByVal frm As frmホストデータ取込, ByVal str処理 As String, ParamArray ByVal args() As Object) As Boolean
+        Return CBool(GetType(frmホストデータ取込).GetMethod(str処理, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, args))
+    End Function
+
+    Private Shared Function 値(ByVal frm As frmホストデータ取込, ByVal str名前 As String) As Object
+        Return GetType(frmホストデータ取込).GetField(str名前, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
+    End Function
+
+    Private Shared Function ファイル(ByVal str名前 As String) As String
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ホストデータ", str名前)
+    End Function
+
+    ''' <summary>SQL の結果の各行（列 値）を返します。</summary>
+    Private Shared Function 一覧(ByVal strSQL As String) As List(Of String)
+        Dim lst As New List(Of String)
+        Dim rs As ADODB.Recordset = Nothing
+        Assert.True(gobjDB.RsSelect(strSQL, rs), gobjDB.エラー内容)
+        Do Until rs.EOF
+            lst.Add(CDB.NullToSpace(rs.Fields("値").Value).ToString)
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        Return lst
+    End Function
+
+    Private Function ログ() As String
+        Dim strファイル() As String = Directory.GetFiles(mstrログフォルダ)
+        Assert.Single(strファイル)
+        Return File.ReadAllText(strファイル(0), System.Text.Encoding.GetEncoding("shift_jis"))
+    End Function
+
+    <Fact>
+    Public Sub 名簿を取り込むと日付の誤った行はログに残り他は新しい台帳ＤＢになる()
+        Dim int連番 As Integer = 0
+        Try
+            Using frm As frmホストデータ取込 = 取込画面()
+                frm.dtp名簿登録日.Value = New Date(2024, 9, 1)
+                frm.cmb登録区分.SelectedIndex = 1
+                Assert.True(実行(frm, "ホストデータ取込", ファイル("名簿.csv"), False), CStr(値(frm, "mstrエラー内容")))
+                Assert.Equal(4, 値(frm, "mint取込件数"))
+                Assert.Equal(1, 値(frm, "mintエラー件数"))
+                Assert.True(実行(frm, "台帳ＤＢ登録"), CStr(値(frm, "mstrエラー内容")))
+            End Using
+
+            Dim strログ As String = ログ()
+            Assert.Contains("行3 " & vbTab & "データ「000000000003,", strログ)
+            Assert.Contains("列:8" & vbTab & "データ「19751350」" & vbTab & "エラー内容「日付の形式が一致しません。」", strログ)
+            Assert.DoesNotContain("000000000001", strログ)
+
+            int連番 = CInt(一覧("SELECT MAX(j_renban) AS 値 FROM E_SENJYO")(0))
+            Assert.Equal({"20240901 2 01 "}, 一覧("SELECT j_tday + ' ' + j_kbn + ' ' + j_moto + ' ' + IsNULL(j_del, '') AS 値 FROM E_SENJYO WHERE j_renban = " & int連番))
+            '桁をそろえ、頁・行を振り直して台帳ＤＢに写し、取込の置き場は空にする
+            Dim str台帳 As String = New C選挙人台帳管理().台帳ＤＢ名(int連番)
+            Assert.Equal({"01001000101000000000 19800101", "01001000102000000000 19820515", "02001000101000000000 19990228", "03002000101000000000 20000401"},
+                         一覧("SELECT d_wkey + ' ' + d_bday AS 値 FROM " & str台帳 & "E_SENDAI ORDER BY d_wkey"))
+            Assert.NotEmpty(一覧("SELECT c_key AS 値 FROM " & str台帳 & "SENCOM WHERE c_hd = '50' AND c_id = '21'"))
+            Assert.Empty(一覧("SELECT d_kojin AS 値 FROM E_SENDAI"))
+        Finally
+            If int連番 > 0 Then
+                Call New C名簿管理().台帳ＤＢ削除(int連番)
+                テスト環境.SQL("DELETE FROM E_SENJYO WHERE j_renban = " & int連番)
+            End If
+            テスト環境.SQL("DELETE FROM E_SENDAI")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub 名簿データ削除は登録状況に削除の印を付け台帳ＤＢを消す()
+        Dim obj名簿管理 As New C名簿管理
+        Assert.True(obj名簿管理.台帳ＤＢ作成(990), obj名簿管理.エラー内容)
+        テスト環境.SQL("INSERT INTO E_SENJYO (j_renban, j_rday, j_tday, j_kbn, j_moto) VALUES (990, '20240101', '20240101', '1', '01')")
+        Try
+            Dim obj台帳管理 As New C選挙人台帳管理
+            Assert.True(obj台帳管理.登録済台帳ＤＢ削除("990"), obj台帳管理.エラー内容)
+            Assert.Equal({"1"}, 一覧("SELECT j_del AS 値 FROM E_SENJYO WHERE j_renban = 990"))
+            Dim rs As ADODB.Recordset = Nothing
+            Assert.False(gobjDB.RsSelect("SELECT d_kojin FROM " & obj台帳管理.台帳ＤＢ名(990) & "E_SENDAI", rs))
+        Finally
+            obj名簿管理.台帳ＤＢ削除(990)
+            テスト環境.SQL("DELETE FROM E_SENJYO WHERE j_renban = 990")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 固定長のファイルは改行の有無で読み方が変わる。日付の型（日付形式CD '02'）は形式 yyyy/mm/dd で読む。
+    ''' </summary>
+    <Theory>
+    <InlineData("1", "固定長.txt")>
+    <InlineData("0", "固定長改行なし.txt")>
+    Public Sub 固定長のファイルは取込設定の改行有無に合った読み方で取り込む(ByVal str改行 As String, ByVal strファイル As String)
+        Assert.True(gobjDB.DbBeginTrans(), gobjDB.エラー内容)
+        Try
+            固定長レイアウト設定(str改行, "1")
+            Using frm As frmホストデータ取込 = 取込画面()
+                Assert.True(実行(frm, "ホストデータ取込", ファイル(strファイル), False), CStr(値(frm, "mstrエラー内容")))
+            End Using
+            Assert.Equal({"000000000001 01 1 山田　太郎 19800101", "000000000002 02 2 鈴木　花子 19820515"},
+                         一覧("SELECT d_kojin + ' ' + d_tou + ' ' + d_sex + ' ' + d_kanji + ' ' + d_bday AS 値 FROM E_SENDAI ORDER BY d_kojin"))
+        Finally
+            gobjDB.DbRollbackTrans()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub 取込項目が重なっていれば取り込まずに項目名を知らせる()
+        Assert.True(gobjDB.DbBeginTrans(), gobjDB.エラー内容)
+        Try
+            固定長レイアウト設定("1", "3")
+            Using frm As frmホストデータ取込 = 取込画面()
+                Assert.False(実行(frm, "ホストデータ取込", ファイル("固定長.txt"), False))
+                Assert.Equal("取込項目の設定に誤りがあります。" & vbCrLf & "(性別、漢字氏名)", 値(frm, "mstrエラー内容"))
+            End Using
+            Assert.Empty(一覧("SELECT d_kojin AS 値 FROM E_SENDAI"))
+        Finally
+            gobjDB.DbRollbackTrans()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 固定長（str改行 '1' 改行あり / '0' なし、35 文字）の取込設定: 個人番号 12、投票区 2、性別（幅
+    ''' str性別幅）、漢字氏名 10、生年月日 10（yyyy/mm/dd）。ほかの項目は先頭位置なし（取り込まない）。
+    ''' </summary>
+    Private Shared Sub 固定長レイアウト設定(ByVal str改行 As String, ByVal str性別幅 As String)
+        テスト環境.SQL("UPDATE SENCOM SET c_sb1 = '2' WHERE c_hd = '50' AND c_id = 'Z1' AND c_key = '004'")
+        テスト環境.SQL("UPDATE SENCOM SET c_sb1 = '" & str改行 & "' WHERE c_hd = '50' AND c_id = 'Z1' AND c_key = '003'")
+        テスト環境.SQL("UPDATE SENCOM SET c_sb1 = '35' WHERE c_hd = '50' AND c_id = 'Z1' AND c_key = '002'")
+        テスト環境.SQL("UPDATE SENCOM SET c_sb4 = NULL WHERE c_hd = '50' AND c_id = 'Z2'")
+        For Each str設定 As String() In {({"001", "1", "12"}), ({"021", "13", "2"}), ({"041", "15", str性別幅}), ({"043", "16", "10"}), ({"044", "26", "10"})}
+            テスト環境.SQL("UPDATE SENCOM SET c_sb4 = '" & str設定(1) & "', c_sb5 = '" & str設定(2) & "' WHERE c_hd = '50' AND c_id = 'Z2' AND c_key = '" & str設定(0) & "'")
+        Next
+        テスト環境.SQL("UPDATE SENCOM SET c_sb3 = '02' WHERE c_hd = '50' AND c_id = 'Z2' AND c_key = '044'")
+    End Sub
+
+    ''' <summary>
+    ''' ini の Compulsory が強制登録なら、エラーのあるデータも強制登録できるものは登録する（桁あふれはしない）。
+    ''' </summary>
+    <Fact>
+    Public Sub 強制登録の設定ではエラーのデータも強制登録できるものは登録する()
+        Dim str元 As String = gobjIni情報.Import_Compulsory
+        gobjIni情報.Import_Compulsory = CIni情報.Import_Compulsory_強制登録
+        Assert.True(gobjDB.DbBeginTrans(), gobjDB.エラー内容)
+        Try
+            Using frm As frmホストデータ取込 = 取込画面()
+                Assert.True(実行(frm, "ホストデータ取込", ファイル("強制登録.csv"), False), CStr(値(frm, "mstrエラー内容")))
+                Assert.Equal(2, 値(frm, "mint取込件数"))
+                Assert.Equal(2, 値(frm, "mintエラー件数"))
+            End Using
+            Assert.Equal({"000000000001 19800101", "000000000002 19751350"},
+                         一覧("SELECT d_kojin + ' ' + d_bday AS 値 FROM E_SENDAI ORDER BY d_kojin"))
+            Dim strログ As String = ログ()
+            Assert.Contains(vbTab & "行2 " & vbTab, strログ)
+            Assert.Contains(vbTab & "行3 強制登録不可" & vbTab, strログ)
+        Finally
+            gobjDB.DbRollbackTrans()
+            gobjIni情報.Import_Compulsory = str元
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 異動データは最新の台帳ＤＢを更新する。台帳に無い個人の異動（論理エラー）は、ini の LogOutput
+    ''' が "1" のときだけログに書く。
+    ''' </summary>
+    <Theory>
+    <InlineData("1", True)>
+    <InlineData("0", False)>
+    Public Sub 異動データは最新の台帳ＤＢを更新し台帳に無い個人はLogOutputに従ってログに書く(ByVal strLogOutput As String, ByVal blnログ As Boolean)
+        Dim str元 As String = gobjIni情報.Import_LogOutput
+        Dim obj名簿管理 As New C名簿管理
+        Dim str台帳 As String = New C選挙人台帳管理().台帳ＤＢ名(980)
+        Assert.True(obj名簿管理.台帳ＤＢ作成(980), obj名簿管理.エラー内容)
+        テスト環境.SQL("INSERT INTO E_SENJYO (j_renban, j_rday, j_tday, j_kbn, j_moto) VALUES (980, '20240101', '20240101', '1', '01')")
+        テスト環境.SQL("INSERT INTO " & str台帳 & "E_SENDAI (d_hd, d_kojin) VALUES ('00', '000000000001')")
+        gobjIni情報.Import_LogOutput = strLogOutput
+        Try
+            Using frm As frmホストデータ取込 = 取込画面()
+                Assert.True(実行(frm, "ホストデータ取込", ファイル("異動.csv"), True), CStr(値(frm, "mstrエラー内容")))
+                Assert.Equal(1, 値(frm, "mint取込件数"))
+                Assert.Equal(1, 値(frm, "mintエラー件数"))
+            End Using
+            Assert.Equal({"12 20270101 888888"}, 一覧("SELECT d_outjiu + ' ' + d_outmday + ' ' + d_mjcd AS 値 FROM " & str台帳 & "E_SENDAI"))
+            If blnログ Then
+                Assert.Contains("行2　異動データの個人番号[000000000009]のデータが最新の台帳ＤＢに登録されていません。", ログ())
+            Else
+                Assert.False(Directory.Exists(mstrログフォルダ) AndAlso Directory.GetFiles(mstrログフォルダ).Length > 0)
+            End If
+        Finally
+            gobjIni情報.Import_LogOutput = str元
+            obj名簿管理.台帳ＤＢ削除(980)
+            テスト環境.SQL("DELETE FROM E_SENJYO WHERE j_renban = 980")
+        End Try
+    End Sub
+
+End Class
