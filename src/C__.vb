@@ -31,6 +31,8 @@ Public Class C日付
                                , Optional ByVal strFormat As String = 書式_和暦年月日) As String
         Dim jpCalendar As CultureInfo = New CultureInfo("ja-JP")
         jpCalendar.DateTimeFormat.Calendar = New JapaneseCalendar()
+        ' 既定の書式（""）の日付部分は元号付き（Mono は和暦にしても西暦の書式のままで、元号が落ちる）
+        jpCalendar.DateTimeFormat.ShortDatePattern = "gg y/M/d"
 
         If IsDate(dat日付) Then
             ' If formatting with the Japanese calendar fails, for example for a date outside its
