@@ -85,7 +85,7 @@ Module mdlメイン
         Else
             If ログイン() = True Then
                 ' This is set only after login, so the login form runs under the system culture.
-                System.Threading.Thread.CurrentThread.CurrentCulture = _
+                System.Windows.Forms.Application.CurrentCulture = _
                 New System.Globalization.CultureInfo("ja-JP")
 
                 System.Windows.Forms.Application.Run(New frmメインメニュー())
