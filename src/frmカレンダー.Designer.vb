@@ -15,6 +15,7 @@ Partial Class frmカレンダー
         '
         'cal日付
         '
+        Me.cal日付.Font = New System.Drawing.Font("Arial", 9.0!)
         Me.cal日付.Location = New System.Drawing.Point(12, 12)
         Me.cal日付.MaxSelectionCount = 1
         Me.cal日付.Name = "cal日付"

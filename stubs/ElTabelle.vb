@@ -1095,6 +1095,11 @@ Namespace GrapeCity.Win.ElTabelle
             If mlst列(e.ColumnIndex).種類 = 列種類.チェック Then
                 objValue = If(CBool(objValue), 1, 0)
             End If
+            '一覧から選ぶだけのコンボは一覧にない値を受け取らない（Mono の DataGridView は最初のコンボ編集で空の値を戻す）
+            Dim objEditor As ComboBoxEditor = mlst列(e.ColumnIndex).エディタ
+            If objEditor IsNot Nothing AndAlso Not objEditor.Editable AndAlso Not objEditor.Items.Contains(文字列(objValue)) Then
+                Return
+            End If
             Dim objCell As セル情報 = セル情報取得(e.ColumnIndex, e.RowIndex)
             If 文字列(objCell.値) <> 文字列(objValue) Then
                 objCell.値 = objValue
