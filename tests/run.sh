@@ -9,6 +9,7 @@ command -v mono >/dev/null || need="$need mono-devel"
 command -v xvfb-run >/dev/null || need="$need xvfb xauth"
 fc-list 2>/dev/null | grep -qi ipagothic || need="$need fonts-ipafont-gothic"
 [ -x /usr/lib/postgresql/15/bin/postgres ] || need="$need postgresql"
+fc-list 2>/dev/null | grep -qi "liberation sans" || need="$need fonts-liberation2"
 if [ -n "$need" ]; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
@@ -21,4 +22,4 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.cons
 # From the tests' build folder, as start.sh runs the program from its own: the ini's relative
 # folders (BackupFolder .\db\ and the like) are taken from the current directory.
 cd tests/bin/Debug/net48
-xvfb-run -a mono "$runner" EturanKanri.Tests.dll -noshadow -parallel none
+timeout 1800 xvfb-run -a mono "$runner" EturanKanri.Tests.dll -noshadow -parallel none
