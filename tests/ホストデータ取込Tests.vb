@@ -18,13 +18,8 @@ Public Class ホストデータ取込Tests
     ''' <summary>取込画面を開き（Load で登録区分が入る）、取込と台帳ＤＢ登録を呼べるようにします。</summary>
     Private Shared Function 取込画面() As frmホストデータ取込
         Dim frm As New frmホストデータ取込
-        frm.Show()
+        表示(frm)
         Return frm
-    End Function
-
-    ''' <summary>取込画面の非公開の処理（ホストデータ取込 / 台帳ＤＢ登録）を呼びます。</summary>
-    Private Shared Function 実行(ByVal frm As frmホストデータ取込, ByVal str処理 As String, ParamArray ByVal args() As Object) As Boolean
-        Return CBool(GetType(frmホストデータ取込).GetMethod(str処理, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, args))
     End Function
 
     Private Shared Function 値(ByVal frm As frmホストデータ取込, ByVal str名前 As String) As Object
@@ -33,19 +28,6 @@ Public Class ホストデータ取込Tests
 
     Private Shared Function ファイル(ByVal str名前 As String) As String
         Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ホストデータ", str名前)
-    End Function
-
-    ''' <summary>SQL の結果の各行（列 値）を返します。</summary>
-    Private Shared Function 一覧(ByVal strSQL As String) As List(Of String)
-        Dim lst As New List(Of String)
-        Dim rs As ADODB.Recordset = Nothing
-        Assert.True(gobjDB.RsSelect(strSQL, rs), gobjDB.エラー内容)
-        Do Until rs.EOF
-            lst.Add(CDB.NullToSpace(rs.Fields("値").Value).ToString)
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        Return lst
     End Function
 
     Private Function ログ() As String
@@ -61,10 +43,10 @@ Public Class ホストデータ取込Tests
             Using frm As frmホストデータ取込 = 取込画面()
                 frm.dtp名簿登録日.Value = New Date(2024, 9, 1)
                 frm.cmb登録区分.SelectedIndex = 1
-                Assert.True(実行(frm, "ホストデータ取込", ファイル("名簿.csv"), False), CStr(値(frm, "mstrエラー内容")))
+                Assert.True(CBool(呼出(frm, "ホストデータ取込", ファイル("名簿.csv"), False)), CStr(値(frm, "mstrエラー内容")))
                 Assert.Equal(4, 値(frm, "mint取込件数"))
                 Assert.Equal(1, 値(frm, "mintエラー件数"))
-                Assert.True(実行(frm, "台帳ＤＢ登録"), CStr(値(frm, "mstrエラー内容")))
+                Assert.True(CBool(呼出(frm, "台帳ＤＢ登録")), CStr(値(frm, "mstrエラー内容")))
             End Using
 
             Dim strログ As String = ログ()
@@ -72,14 +54,14 @@ Public Class ホストデータ取込Tests
             Assert.Contains("列:8" & vbTab & "データ「19751350」" & vbTab & "エラー内容「日付の形式が一致しません。」", strログ)
             Assert.DoesNotContain("000000000001", strログ)
 
-            int連番 = CInt(一覧("SELECT MAX(j_renban) AS 値 FROM E_SENJYO")(0))
-            Assert.Equal({"20240901 2 01 "}, 一覧("SELECT j_tday + ' ' + j_kbn + ' ' + j_moto + ' ' + IsNULL(j_del, '') AS 値 FROM E_SENJYO WHERE j_renban = " & int連番))
+            int連番 = CInt(値一覧("SELECT MAX(j_renban) AS 値 FROM E_SENJYO")(0))
+            Assert.Equal({"20240901 2 01 "}, 値一覧("SELECT j_tday + ' ' + j_kbn + ' ' + j_moto + ' ' + IsNULL(j_del, '') AS 値 FROM E_SENJYO WHERE j_renban = " & int連番))
             '桁をそろえ、頁・行を振り直して台帳ＤＢに写し、取込の置き場は空にする
             Dim str台帳 As String = New C選挙人台帳管理().台帳ＤＢ名(int連番)
             Assert.Equal({"01001000101000000000 19800101", "01001000102000000000 19820515", "02001000101000000000 19990228", "03002000101000000000 20000401"},
-                         一覧("SELECT d_wkey + ' ' + d_bday AS 値 FROM " & str台帳 & "E_SENDAI ORDER BY d_wkey"))
-            Assert.NotEmpty(一覧("SELECT c_key AS 値 FROM " & str台帳 & "SENCOM WHERE c_hd = '50' AND c_id = '21'"))
-            Assert.Empty(一覧("SELECT d_kojin AS 値 FROM E_SENDAI"))
+                         値一覧("SELECT d_wkey + ' ' + d_bday AS 値 FROM " & str台帳 & "E_SENDAI ORDER BY d_wkey"))
+            Assert.NotEmpty(値一覧("SELECT c_key AS 値 FROM " & str台帳 & "SENCOM WHERE c_hd = '50' AND c_id = '21'"))
+            Assert.Empty(値一覧("SELECT d_kojin AS 値 FROM E_SENDAI"))
         Finally
             If int連番 > 0 Then
                 Call New C名簿管理().台帳ＤＢ削除(int連番)
@@ -97,7 +79,7 @@ Public Class ホストデータ取込Tests
         Try
             Dim obj台帳管理 As New C選挙人台帳管理
             Assert.True(obj台帳管理.登録済台帳ＤＢ削除("990"), obj台帳管理.エラー内容)
-            Assert.Equal({"1"}, 一覧("SELECT j_del AS 値 FROM E_SENJYO WHERE j_renban = 990"))
+            Assert.Equal({"1"}, 値一覧("SELECT j_del AS 値 FROM E_SENJYO WHERE j_renban = 990"))
             Dim rs As ADODB.Recordset = Nothing
             Assert.False(gobjDB.RsSelect("SELECT d_kojin FROM " & obj台帳管理.台帳ＤＢ名(990) & "E_SENDAI", rs))
         Finally
@@ -117,10 +99,10 @@ Public Class ホストデータ取込Tests
         Try
             固定長レイアウト設定(str改行, "1")
             Using frm As frmホストデータ取込 = 取込画面()
-                Assert.True(実行(frm, "ホストデータ取込", ファイル(strファイル), False), CStr(値(frm, "mstrエラー内容")))
+                Assert.True(CBool(呼出(frm, "ホストデータ取込", ファイル(strファイル), False)), CStr(値(frm, "mstrエラー内容")))
             End Using
             Assert.Equal({"000000000001 01 1 山田　太郎 19800101", "000000000002 02 2 鈴木　花子 19820515"},
-                         一覧("SELECT d_kojin + ' ' + d_tou + ' ' + d_sex + ' ' + d_kanji + ' ' + d_bday AS 値 FROM E_SENDAI ORDER BY d_kojin"))
+                         値一覧("SELECT d_kojin + ' ' + d_tou + ' ' + d_sex + ' ' + d_kanji + ' ' + d_bday AS 値 FROM E_SENDAI ORDER BY d_kojin"))
         Finally
             gobjDB.DbRollbackTrans()
         End Try
@@ -132,10 +114,10 @@ Public Class ホストデータ取込Tests
         Try
             固定長レイアウト設定("1", "3")
             Using frm As frmホストデータ取込 = 取込画面()
-                Assert.False(実行(frm, "ホストデータ取込", ファイル("固定長.txt"), False))
+                Assert.False(CBool(呼出(frm, "ホストデータ取込", ファイル("固定長.txt"), False)))
                 Assert.Equal("取込項目の設定に誤りがあります。" & vbCrLf & "(性別、漢字氏名)", 値(frm, "mstrエラー内容"))
             End Using
-            Assert.Empty(一覧("SELECT d_kojin AS 値 FROM E_SENDAI"))
+            Assert.Empty(値一覧("SELECT d_kojin AS 値 FROM E_SENDAI"))
         Finally
             gobjDB.DbRollbackTrans()
         End Try
@@ -166,12 +148,12 @@ Public Class ホストデータ取込Tests
         Assert.True(gobjDB.DbBeginTrans(), gobjDB.エラー内容)
         Try
             Using frm As frmホストデータ取込 = 取込画面()
-                Assert.True(実行(frm, "ホストデータ取込", ファイル("強制登録.csv"), False), CStr(値(frm, "mstrエラー内容")))
+                Assert.True(CBool(呼出(frm, "ホストデータ取込", ファイル("強制登録.csv"), False)), CStr(値(frm, "mstrエラー内容")))
                 Assert.Equal(2, 値(frm, "mint取込件数"))
                 Assert.Equal(2, 値(frm, "mintエラー件数"))
             End Using
             Assert.Equal({"000000000001 19800101", "000000000002 19751350"},
-                         一覧("SELECT d_kojin + ' ' + d_bday AS 値 FROM E_SENDAI ORDER BY d_kojin"))
+                         値一覧("SELECT d_kojin + ' ' + d_bday AS 値 FROM E_SENDAI ORDER BY d_kojin"))
             Dim strログ As String = ログ()
             Assert.Contains(vbTab & "行2 " & vbTab, strログ)
             Assert.Contains(vbTab & "行3 強制登録不可" & vbTab, strログ)
@@ -198,11 +180,11 @@ Public Class ホストデータ取込Tests
         gobjIni情報.Import_LogOutput = strLogOutput
         Try
             Using frm As frmホストデータ取込 = 取込画面()
-                Assert.True(実行(frm, "ホストデータ取込", ファイル("異動.csv"), True), CStr(値(frm, "mstrエラー内容")))
+                Assert.True(CBool(呼出(frm, "ホストデータ取込", ファイル("異動.csv"), True)), CStr(値(frm, "mstrエラー内容")))
                 Assert.Equal(1, 値(frm, "mint取込件数"))
                 Assert.Equal(1, 値(frm, "mintエラー件数"))
             End Using
-            Assert.Equal({"12 20270101 888888"}, 一覧("SELECT d_outjiu + ' ' + d_outmday + ' ' + d_mjcd AS 値 FROM " & str台帳 & "E_SENDAI"))
+            Assert.Equal({"12 20270101 888888"}, 値一覧("SELECT d_outjiu + ' ' + d_outmday + ' ' + d_mjcd AS 値 FROM " & str台帳 & "E_SENDAI"))
             If blnログ Then
                 Assert.Contains("行2　異動データの個人番号[000000000009]のデータが最新の台帳ＤＢに登録されていません。", ログ())
             Else

@@ -16,7 +16,7 @@ Public Class レイアウト設定Tests
     Private ReadOnly mobj元のレイアウト() As Cレイアウト管理.stレイアウト
 
     Public Sub New()
-        利用者("admin")
+        ログイン("admin")
         mobj元のレイアウト = 登録済のレイアウト()
     End Sub
 
@@ -40,20 +40,20 @@ Public Class レイアウト設定Tests
     ''' <summary>利用者が一覧の（列, 行）に入力したことにします。</summary>
     Private Shared Sub 入力(ByVal frm As frmレイアウト設定, ByVal intCol As col, ByVal intRow As Integer, ByVal strValue As String)
         frm.elt設定(intCol, intRow).Value = strValue
-        非公開呼出し(frm, "elt設定_ValueChanged", frm.elt設定, 値変更(intCol, intRow))
+        呼出(frm, "elt設定_ValueChanged", frm.elt設定, 値変更(intCol, intRow))
     End Sub
 
     <Fact>
     Public Sub 変えた枠の幅は同じ表示桁の行に広がり登録して開き直すと見える()
         Using frm As New frmレイアウト設定
-            画面表示(frm)
+            表示(frm)
             Assert.True(frm.cmd登録.Enabled)
             入力(frm, col.枠の幅, 行(frm, "021"), "77")
             Assert.Equal({"レイアウト設定データの登録を行います。よろしいですか？", "レイアウトデータを登録しました。"}, _
                          メッセージ応答(AddressOf frm.cmd登録.PerformClick))
         End Using
         Using frm As New frmレイアウト設定
-            画面表示(frm)
+            表示(frm)
             For intRow As Integer = 0 To frm.elt設定.MaxRows - 1
                 Dim str項目CD As String = frm.elt設定(col.項目CD, intRow).Text
                 Dim str元 As String = mobj元のレイアウト.First(Function(o) o.項目CD = str項目CD).枠の幅
@@ -65,7 +65,7 @@ Public Class レイアウト設定Tests
     <Fact>
     Public Sub 同じ表示桁と表示行の項目や空いた欄があれば登録しない()
         Using frm As New frmレイアウト設定
-            画面表示(frm)
+            表示(frm)
             '簿冊番号を投票区と同じ表示桁にすると、枠の幅はその桁の行のものになる
             Dim int簿冊 As Integer = 行(frm, "022")
             入力(frm, col.表示列, int簿冊, "1")

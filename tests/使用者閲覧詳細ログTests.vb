@@ -19,7 +19,7 @@ Public Class 使用者閲覧詳細ログTests
     Private ReadOnly mstrログフォルダ As String = IO.Path.Combine(IO.Path.GetTempPath, "h3詳細ログ" & Guid.NewGuid.ToString("N"))
 
     Public Sub New()
-        利用者("admin")
+        ログイン("admin")
         申出追加("20180601", "3", "調査会社")
         閲覧追加("20180601", 1, "20180602", "閲覧　一郎")
         閲覧追加("20180601", 2, "20180603", "閲覧　二郎")
@@ -49,11 +49,11 @@ Public Class 使用者閲覧詳細ログTests
                    "UPDATE SENCOM SET c_sb1 = '" & obj設定.ログファイル出力先 & "' WHERE c_hd = '50' AND c_id = '41' AND c_key = '041'")
         Try
             Using frm As New frm使用者閲覧詳細ログ
-                画面表示(frm)
+                表示(frm)
                 frm.txt日付開始.Text = "平成30年6月1日"
                 frm.txt日付終了.Text = "平成30年6月30日"
                 Dim obj引数() As Object = {"2018/06/01", "2018/06/30", ""}
-                Assert.Equal(1, 非公開関数(frm, "閲覧ログ表示", obj引数))
+                Assert.Equal(1, 呼出(frm, "閲覧ログ表示", obj引数))
                 '二つ目の閲覧のファイルはない
                 Assert.StartsWith("閲覧詳細ログファイルのオープンでエラーが発生しました。", CStr(obj引数(2)))
                 With frm.eltログ

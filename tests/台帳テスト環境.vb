@@ -84,6 +84,17 @@ Public Class 台帳フィクスチャ
         Return obj
     End Function
 
+    ''' <summary>台帳の選挙人を個人番号で読みます（無ければ Nothing）。</summary>
+    Friend Function 台帳の選挙人(ByVal str個人番号 As String) As C選挙人台帳管理.st選挙人台帳?
+        Dim obj台帳管理 As New C選挙人台帳管理
+        Dim st選挙人 As New C選挙人台帳管理.st選挙人台帳
+        st選挙人.デフォルト未設定 = True
+        st選挙人.個人番号 = str個人番号
+        Assert.True(obj台帳管理.台帳データ検索_複数条件(台帳ＤＢ番号, st選挙人), obj台帳管理.エラー内容)
+        If obj台帳管理.台帳検索データ取得(st選挙人) Then Return Nothing
+        Return st選挙人
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Dim obj台帳管理 As New C選挙人台帳管理
         Assert.True(obj台帳管理.登録済台帳ＤＢ削除(台帳ＤＢ番号.ToString), obj台帳管理.エラー内容)

@@ -6,7 +6,7 @@ Public Class 名簿データ一括更新Tests
 
     Public Sub New(ByVal obj台帳 As 台帳フィクスチャ)
         テスト環境.準備()
-        画面テスト環境.ログイン("admin")
+        ログイン("admin")
         mobj台帳 = obj台帳
     End Sub
 
@@ -21,7 +21,7 @@ Public Class 名簿データ一括更新Tests
     <Fact>
     Public Sub 貼り付けた個人番号を照合し登録済の行はロックして非合致の行に印を付ける()
         Using frm As New frm名簿データ一括更新
-            画面テスト環境.表示(frm)
+            表示(frm)
             貼り付けて照合(frm, "100000000002" & vbCrLf & "９９９" & vbCrLf)
             With frm.elt名簿
                 Assert.Equal("1", .Item(0, 0).Text)
@@ -43,28 +43,30 @@ Public Class 名簿データ一括更新Tests
     Public Sub 設定した１１条とＤＶは設定済検索で見つかる()
         Dim obj台帳管理 As New C選挙人台帳管理
         Try
-            Using frm As New frm名簿データ一括更新, obj応答 As New ダイアログ応答
-                画面テスト環境.表示(frm)
-                '１１条（選管異動日１）
-                貼り付けて照合(frm, "100000000007")
-                frm.elt名簿.Item(2, 0).Value = 1
-                frm.elt名簿.Item(3, 0).Value = "令和6年8月20日"
-                frm.cmd更新.PerformClick()
-                frm.cmd検索.PerformClick()
-                Assert.Equal({"100000000004", "100000000007"}, 一覧の個人番号(frm))
-                Assert.Equal(#8/20/2024#, CDate(frm.elt名簿.Item(3, 行(frm, "100000000007")).Text))
-                Assert.Equal(#7/10/2024#, CDate(frm.elt名簿.Item(3, 行(frm, "100000000004")).Text))
+            Using frm As New frm名簿データ一括更新
+                Dim lstメッセージ = メッセージ応答(
+                    Sub()
+                        表示(frm)
+                        '１１条（選管異動日１）
+                        貼り付けて照合(frm, "100000000007")
+                        frm.elt名簿.Item(2, 0).Value = 1
+                        frm.elt名簿.Item(3, 0).Value = "令和6年8月20日"
+                        frm.cmd更新.PerformClick()
+                        frm.cmd検索.PerformClick()
+                        Assert.Equal({"100000000004", "100000000007"}, 一覧の個人番号(frm))
+                        Assert.Equal(#8/20/2024#, CDate(frm.elt名簿.Item(3, 行(frm, "100000000007")).Text))
+                        Assert.Equal(#7/10/2024#, CDate(frm.elt名簿.Item(3, 行(frm, "100000000004")).Text))
 
-                'ＤＶ
-                frm.optＤＶ.Checked = True
-                Assert.True(frm.elt名簿.Columns(3).Hidden)
-                Assert.False(frm.elt名簿.Columns(4).Hidden)
-                貼り付けて照合(frm, "100000000007")
-                frm.elt名簿.Item(4, 0).Value = 1
-                frm.cmd更新.PerformClick()
-                frm.cmd検索.PerformClick()
-                Assert.Equal({"100000000007"}, 一覧の個人番号(frm))
-
+                        'ＤＶ
+                        frm.optＤＶ.Checked = True
+                        Assert.True(frm.elt名簿.Columns(3).Hidden)
+                        Assert.False(frm.elt名簿.Columns(4).Hidden)
+                        貼り付けて照合(frm, "100000000007")
+                        frm.elt名簿.Item(4, 0).Value = 1
+                        frm.cmd更新.PerformClick()
+                        frm.cmd検索.PerformClick()
+                        Assert.Equal({"100000000007"}, 一覧の個人番号(frm))
+                    End Sub)
                 Assert.Equal(New String() {
                     "更新を行います。よろしいですか？" & vbCrLf & vbCrLf & "      チェック件数： １件" & vbCrLf & "   未チェック件数： ０件",
                     "更新しました。",
@@ -72,17 +74,14 @@ Public Class 名簿データ一括更新Tests
                     "一覧に表示されている内容はクリアされます。よろしいですか？",
                     "更新を行います。よろしいですか？" & vbCrLf & vbCrLf & "      チェック件数： １件" & vbCrLf & "   未チェック件数： ０件",
                     "更新しました。",
-                    "一覧に表示されている内容はクリアされます。よろしいですか？"}, obj応答.メッセージ)
+                    "一覧に表示されている内容はクリアされます。よろしいですか？"}, lstメッセージ)
             End Using
 
-            Dim st選挙人 As New C選挙人台帳管理.st選挙人台帳
-            st選挙人.デフォルト未設定 = True
-            st選挙人.個人番号 = "100000000007"
-            Assert.True(obj台帳管理.台帳データ検索_複数条件(mobj台帳.台帳ＤＢ番号, st選挙人))
-            Assert.False(obj台帳管理.台帳検索データ取得(st選挙人))
-            Assert.Equal("21", st選挙人.選管異動事由１)
-            Assert.Equal("20240820", st選挙人.選管異動日１)
-            Assert.Equal("1", st選挙人.ＤＶフラグ)
+            Dim st選挙人 As C選挙人台帳管理.st選挙人台帳? = mobj台帳.台帳の選挙人("100000000007")
+            Assert.True(st選挙人.HasValue)
+            Assert.Equal("21", st選挙人.Value.選管異動事由１)
+            Assert.Equal("20240820", st選挙人.Value.選管異動日１)
+            Assert.Equal("1", st選挙人.Value.ＤＶフラグ)
         Finally
             Dim st元 As New C選挙人台帳管理.st選挙人台帳
             With st元
@@ -115,34 +114,36 @@ Public Class 名簿データ一括更新Tests
 
     <Fact>
     Public Sub 重複した個人番号と不正な日付は照合も更新もしない()
-        Using frm As New frm名簿データ一括更新, obj応答 As New ダイアログ応答
-            画面テスト環境.表示(frm)
-            貼り付けて照合(frm, "100000000008" & vbCrLf & "100000000008")
-            Assert.Equal("", frm.elt名簿.Item(0, 0).Text)
-            Assert.Equal(Color.Pink, frm.elt名簿.Item(1, 1).BackColor)
+        Using frm As New frm名簿データ一括更新
+            Dim lstメッセージ = メッセージ応答(
+                Sub()
+                    表示(frm)
+                    貼り付けて照合(frm, "100000000008" & vbCrLf & "100000000008")
+                    Assert.Equal("", frm.elt名簿.Item(0, 0).Text)
+                    Assert.Equal(Color.Pink, frm.elt名簿.Item(1, 1).BackColor)
 
-            frm.elt名簿.Item(1, 1).Value = ""
-            frm.cmd照合.PerformClick()
-            frm.elt名簿.Item(2, 0).Value = 1
-            frm.elt名簿.Item(3, 0).Value = "8月32日"
-            frm.cmd更新.PerformClick()
-            Assert.Equal(Color.Pink, frm.elt名簿.Item(3, 0).BackColor)
-
+                    frm.elt名簿.Item(1, 1).Value = ""
+                    frm.cmd照合.PerformClick()
+                    frm.elt名簿.Item(2, 0).Value = 1
+                    frm.elt名簿.Item(3, 0).Value = "8月32日"
+                    frm.cmd更新.PerformClick()
+                    Assert.Equal(Color.Pink, frm.elt名簿.Item(3, 0).BackColor)
+                End Sub)
             Assert.Equal({"同一の個人番号が複数の行に入力されています。",
-                          "日付が不正な欄があるため更新できません。"}, obj応答.メッセージ)
+                          "日付が不正な欄があるため更新できません。"}, lstメッセージ)
         End Using
     End Sub
 
     <Fact>
     Public Sub 選んだセルをタブ区切りでコピーし見出しのクリックで並べ替える()
         Using frm As New frm名簿データ一括更新
-            画面テスト環境.表示(frm)
+            表示(frm)
             貼り付けて照合(frm, "100000000012" & vbCrLf & "100000000001" & vbCrLf & "100000000005")
 
             '見出しのクリック（カナ氏名の順、同じ列をもう一度で解除）
             Dim objClick As GrapeCity.Win.ElTabelle.ClickEventArgs = DirectCast(Activator.CreateInstance(GetType(GrapeCity.Win.ElTabelle.ClickEventArgs),
                 Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, New Object() {6}, Nothing), GrapeCity.Win.ElTabelle.ClickEventArgs)
-            画面テスト環境.呼出(frm, "elt名簿_ColumnHeaders_HeadersClick", frm.elt名簿, objClick)
+            呼出(frm, "elt名簿_ColumnHeaders_HeadersClick", frm.elt名簿, objClick)
             Assert.Equal({"100000000001", "100000000005", "100000000012"},
                          {frm.elt名簿.Item(1, 0).Text, frm.elt名簿.Item(1, 1).Text, frm.elt名簿.Item(1, 2).Text})
 

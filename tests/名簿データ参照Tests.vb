@@ -4,13 +4,13 @@ Public Class 名簿データ参照Tests
 
     Public Sub New(ByVal obj台帳 As 台帳フィクスチャ)
         テスト環境.準備()
-        画面テスト環境.ログイン("admin")
+        ログイン("admin")
     End Sub
 
     <Fact>
     Public Sub 開始行から件数分の選挙人を二行ずつ名称付きで表示する()
         Using frm As New frm名簿データ参照
-            画面テスト環境.表示(frm)
+            表示(frm)
             Assert.Equal(台帳フィクスチャ.名簿登録日_和暦, frm.cbo名簿登録日.Text)
 
             frm.txt開始行.Text = "1"
@@ -50,32 +50,34 @@ Public Class 名簿データ参照Tests
 
     <Fact>
     Public Sub 開始行と件数は数字だけを受け付ける()
-        Using frm As New frm名簿データ参照, obj応答 As New ダイアログ応答
-            画面テスト環境.表示(frm)
-            Dim objKey As New KeyPressEventArgs("a"c)
-            画面テスト環境.呼出(frm, "txt開始行_KeyPress", frm.txt件数, objKey)
-            Assert.True(objKey.Handled)
-            objKey = New KeyPressEventArgs("7"c)
-            画面テスト環境.呼出(frm, "txt開始行_KeyPress", frm.txt件数, objKey)
-            Assert.False(objKey.Handled)
+        Using frm As New frm名簿データ参照
+            Dim lstメッセージ = メッセージ応答(
+                Sub()
+                    表示(frm)
+                    Dim objKey As New KeyPressEventArgs("a"c)
+                    呼出(frm, "txt開始行_KeyPress", frm.txt件数, objKey)
+                    Assert.True(objKey.Handled)
+                    objKey = New KeyPressEventArgs("7"c)
+                    呼出(frm, "txt開始行_KeyPress", frm.txt件数, objKey)
+                    Assert.False(objKey.Handled)
 
-            frm.txt件数.Text = "1x"
-            Dim objCancel As New System.ComponentModel.CancelEventArgs
-            画面テスト環境.呼出(frm, "数値フィールド_Validating", frm.txt件数, objCancel)
-            Assert.True(objCancel.Cancel)
+                    frm.txt件数.Text = "1x"
+                    Dim objCancel As New System.ComponentModel.CancelEventArgs
+                    呼出(frm, "数値フィールド_Validating", frm.txt件数, objCancel)
+                    Assert.True(objCancel.Cancel)
 
-            frm.txt件数.Text = ""
-            frm.cmd表示.PerformClick()
-            Assert.Equal(0, frm.elt名簿.MaxRows)
+                    frm.txt件数.Text = ""
+                    frm.cmd表示.PerformClick()
+                    Assert.Equal(0, frm.elt名簿.MaxRows)
 
-            frm.txt件数.Text = "10"
-            frm.txt開始行.Text = "13"
-            frm.cmd表示.PerformClick()
-            Assert.Equal(0, frm.elt名簿.MaxRows)
-
+                    frm.txt件数.Text = "10"
+                    frm.txt開始行.Text = "13"
+                    frm.cmd表示.PerformClick()
+                    Assert.Equal(0, frm.elt名簿.MaxRows)
+                End Sub)
             Assert.Equal({"数字を入力してください。",
                           "「件数」欄には表示する件数を入力してください。",
-                          "指定行以降の名簿データは登録されていません。"}, obj応答.メッセージ)
+                          "指定行以降の名簿データは登録されていません。"}, lstメッセージ)
         End Using
     End Sub
 

@@ -17,9 +17,9 @@ Public Class 名簿登録日変更Tests
 
     <Fact>
     Public Sub 選んだ名簿の登録日を変えると台帳登録状況に入り一覧に出る()
-        利用者("admin")
+        ログイン("admin")
         Using frm As New frm名簿登録日変更
-            画面表示(frm)
+            表示(frm)
             Assert.Equal({"803:令和3年4月1日", "801:令和2年4月1日"}, 一覧(frm.elt名簿登録日))
             frm.elt名簿登録日.ActivePosition = New GrapeCity.Win.ElTabelle.Position(1, 1)
             frm.dtp変更後名簿登録日.Value = #4/1/2022#
@@ -35,19 +35,19 @@ Public Class 名簿登録日変更Tests
 
     <Fact>
     Public Sub 削除画面も削除されていない名簿を新しい順に並べ参照だけの利用者は変更も削除もできない()
-        利用者("admin")
+        ログイン("admin")
         Using frm As New frm名簿データ削除
-            画面表示(frm)
+            表示(frm)
             Assert.Equal({"803:令和3年4月1日", "801:令和2年4月1日"}, 一覧(frm.elt名簿登録日))
             Assert.True(frm.cmd削除.Enabled)
         End Using
-        利用者("user")
+        ログイン("user")
         Using frm As New frm名簿データ削除
-            画面表示(frm)
+            表示(frm)
             Assert.False(frm.cmd削除.Enabled)
         End Using
         Using frm As New frm名簿登録日変更
-            画面表示(frm)
+            表示(frm)
             Assert.Equal(2, frm.elt名簿登録日.MaxRows)
             Assert.False(frm.cmd変更実行.Enabled)
         End Using

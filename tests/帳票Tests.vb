@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports NPOI.SS.UserModel
 
 ''' <summary>帳票（frm帳票 が C閲覧ログ管理 の閲覧ログから C帳票_名簿閲覧状況一覧表 / C帳票_公示用 のファイルを作る）</summary>
@@ -39,17 +38,6 @@ Public Class 帳票Tests
                       "('20190401', 3, 1, '20190412', '1000', '1100', '対象外', '')")
     End Sub
 
-    Private Sub 申出削除()
-        テスト環境.SQL("DELETE FROM E_SENLOG WHERE l_sday = '20190401'")
-        テスト環境.SQL("DELETE FROM E_SENHAN WHERE h_sday = '20190401'")
-        テスト環境.SQL("DELETE FROM E_SENSYA WHERE s_sday = '20190401'")
-        テスト環境.SQL("DELETE FROM E_SENSIN WHERE s_sday = '20190401'")
-    End Sub
-
-    Private Shared Function 呼出(ByVal frm As frm帳票, ByVal str名前 As String, ByVal args() As Object) As Object
-        Return GetType(frm帳票).GetMethod(str名前, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, args)
-    End Function
-
     ''' <summary>保存された .xls の先頭シートの各行（セルの文字列をタブでつなぐ。末尾の空セルは除く）</summary>
     Private Shared Function シート行(ByVal strファイル As String) As List(Of String)
         Dim col行 As New List(Of String)
@@ -87,7 +75,7 @@ Public Class 帳票Tests
         Try
             Assert.Equal(2, 帳票作成(False, "2019/04/01", "2019/04/30", "", strメッセージ))
         Finally
-            申出削除()
+            申出削除("20190401")
         End Try
         Dim col行 As List(Of String) = シート行(mstr作成フォルダ & "選挙人名簿閲覧状況一覧.xls")
         Assert.Equal("閲覧期間" & vbTab & "平成31年4月1日 ～ 平成31年4月30日" & vbTab & vbTab & vbTab & vbTab & "公表件数" & vbTab & "2件", col行(1))
@@ -105,7 +93,7 @@ Public Class 帳票Tests
         Try
             Assert.Equal(2, 帳票作成(True, "2019/04/01", "2019/04/30", "2020/05/15", strメッセージ))
         Finally
-            申出削除()
+            申出削除("20190401")
         End Try
         Dim col行 As List(Of String) = シート行(mstr作成フォルダ & "公示用閲覧状況一覧.xls")
         Assert.Equal("閲覧期間" & vbTab & vbTab & "平成31年4月1日 ～ 平成31年4月30日" & vbTab & "公示日" & vbTab & "令和2年5月15日", col行(1))

@@ -18,7 +18,7 @@ Public Class 申出一覧Tests
     End Enum
 
     Public Sub New()
-        利用者("admin")
+        ログイン("admin")
         申出追加("20170305", "調査会社", {"閲覧　一郎", "閲覧　二郎"})
         申出追加("20170306", "研究会", {"研究　花子"})
         申出追加("20170401", "範囲外の会", {"範囲　外"})
@@ -43,7 +43,7 @@ Public Class 申出一覧Tests
     <Fact>
     Public Sub 範囲の申出を閲覧者ごとの行に並べ表示し直すと前の表示を残さない()
         Using frm As New frm申出一覧
-            画面表示(frm)
+            表示(frm)
             frm.txt日付開始.Text = "平成29年3月1日"
             frm.txt日付終了.Text = "平成29年3月31日"
             Assert.Empty(メッセージ応答(AddressOf frm.cmd申出表示.PerformClick))
@@ -71,7 +71,7 @@ Public Class 申出一覧Tests
     <Fact>
     Public Sub 日付の誤りと空の範囲は伝え逆順の範囲は入れ替えて探す()
         Using frm As New frm申出一覧
-            画面表示(frm)
+            表示(frm)
             frm.txt日付開始.Text = "平成29年13月1日"
             Assert.Equal({"正しい日付を入力してください。"}, メッセージ応答(AddressOf frm.cmd申出表示.PerformClick))
             frm.txt日付開始.Text = ""
@@ -94,7 +94,7 @@ Public Class 申出一覧Tests
     <Fact>
     Public Sub カレンダーは欄の日付で開き選んだ日付を和暦で欄に書く()
         Using frm As New frm申出一覧
-            画面表示(frm)
+            表示(frm)
             frm.txt日付終了.Text = "平成29年3月31日"
             Dim dat開いた日付 As Date
             メッセージ応答(AddressOf frm.cmdカレンダー終了.PerformClick, 画面操作:= _

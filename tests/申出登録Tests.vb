@@ -1,28 +1,19 @@
 ''' <summary>
 ''' 閲覧申出の登録画面（frm申出登録）と表示範囲選択画面（frm表示範囲選択）。
-''' 画面はログイン後と同じく ja-JP の書式で動かします。申出はテストごとに別の申請日で作り、終わったら消します。
+''' 申出はテストごとに別の申請日で作り、終わったら消します。
 ''' 台帳ＤＢがないときの投票区・町丁目は主データベースの SENCOM（seed.sql）のものです。
 ''' </summary>
 Public Class 申出登録Tests
     Implements IDisposable
 
-    Private ReadOnly mobj元の書式 As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
     Private mstr申請日 As String = ""
 
     Public Sub New()
         テスト環境.準備()
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ja-JP")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If mstr申請日 <> "" Then
-            Dim strDB日付 As String = CDate(mstr申請日).ToString("yyyyMMdd")
-            テスト環境.SQL("DELETE FROM E_SENSIN WHERE s_sday = '" & strDB日付 & "'")
-            テスト環境.SQL("DELETE FROM E_SENSYA WHERE s_sday = '" & strDB日付 & "'")
-            テスト環境.SQL("DELETE FROM E_SENHAN WHERE h_sday = '" & strDB日付 & "'")
-            テスト環境.SQL("DELETE FROM E_SENLOG WHERE l_sday = '" & strDB日付 & "'")
-        End If
-        Threading.Thread.CurrentThread.CurrentCulture = mobj元の書式
+        If mstr申請日 <> "" Then 申出削除(CDate(mstr申請日).ToString("yyyyMMdd"))
     End Sub
 
     ''' <summary>申請日 str申請日 に、閲覧者一人・投票区 01 の申出をクラスで登録します。</summary>
@@ -50,10 +41,7 @@ Public Class 申出登録Tests
     End Function
 
     Private Function 件数(ByVal strテーブル As String, ByVal str条件 As String) As Integer
-        Dim rs As ADODB.Recordset = Nothing
-        Assert.True(gobjDB.RsSelect("SELECT COUNT(*) AS 件数 FROM " & strテーブル & " WHERE " & str条件, rs), gobjDB.エラー内容)
-        件数 = CInt(rs.Fields("件数").Value)
-        rs.Close()
+        Return CInt(値一覧("SELECT COUNT(*) AS 値 FROM " & strテーブル & " WHERE " & str条件)(0))
     End Function
 
     Private Function 登録画面(ByVal enmモード As frm申出登録.処理モードenum, Optional ByVal obj申出 As C閲覧申出管理.st閲覧申出 = Nothing) As frm申出登録
@@ -63,14 +51,14 @@ Public Class 申出登録Tests
             frm.表示対象申請日 = obj申出.申請日
             frm.表示対象申請連番 = obj申出.申請連番
         End If
-        frm.Show()
+        表示(frm)
         Return frm
     End Function
 
     ''' <summary>表示範囲選択画面の範囲名のセル（先頭の列の intRow 行目）をクリックします。</summary>
     Private Sub 範囲クリック(ByVal frm As frm表示範囲選択, ByVal intRow As Integer)
         frm.elt表示範囲.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, intRow)
-        非公開呼出し(frm, "elt表示範囲_CellClick", Nothing, Nothing)
+        呼出(frm, "elt表示範囲_CellClick", Nothing, Nothing)
     End Sub
 
     <Fact>
@@ -229,7 +217,7 @@ Public Class 申出登録Tests
         テスト環境.SQL("INSERT INTO E_SENLOG (l_sday, l_renban, l_erenban, l_eday) VALUES ('19990112', 1, 1, '19990113')")
         Dim frm As frm申出登録 = 登録画面(frm申出登録.処理モードenum.削除, obj元)
 
-        Assert.Equal({"この閲覧申出を削除します。よろしいですか？"}, メッセージ応答(AddressOf frm.cmd登録.PerformClick, Windows.Forms.DialogResult.Cancel))
+        Assert.Equal({"この閲覧申出を削除します。よろしいですか？"}, メッセージ応答(AddressOf frm.cmd登録.PerformClick, DialogResult.Cancel))
         Assert.False(frm.処理実行)
         Assert.Equal(1, 申出検索("1999/01/12").閲覧申出件数)
 
@@ -246,7 +234,7 @@ Public Class 申出登録Tests
             .閲覧範囲選択区分 = C閲覧申出管理.閲覧範囲選択区分_町丁目
             .閲覧範囲情報 = {New C閲覧申出管理.st閲覧範囲 With {.閲覧範囲CD = "002"}}
             .入力可 = True
-            .Show()
+            表示(frm)
             Assert.Equal("町丁目", .lbl選択種別.Text)
             Assert.Equal(4, .elt表示範囲.MaxRows)
             Assert.Equal("1", .elt表示範囲(2, 1).Text)
@@ -264,12 +252,12 @@ Public Class 申出登録Tests
             .閲覧範囲情報 = {}
             .入力可 = False
             .閲覧済 = True
-            .Show()
+            表示(frm)
             範囲クリック(frm, 2)
             Assert.False(.cmd選択終了.Enabled)
 
             Assert.Equal({"既に閲覧を行っている内容ですが、表示範囲を修正更新されますか？"}, _
-                         メッセージ応答(Sub() 非公開呼出し(frm, "frm表示範囲選択_KeyDown", frm, New Windows.Forms.KeyEventArgs(Windows.Forms.Keys.ControlKey))))
+                         メッセージ応答(Sub() 呼出(frm, "frm表示範囲選択_KeyDown", frm, New KeyEventArgs(Keys.ControlKey))))
             Assert.True(.cmd選択終了.Enabled)
             範囲クリック(frm, 2)
             .cmd選択終了.PerformClick()

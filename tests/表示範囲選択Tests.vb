@@ -16,7 +16,7 @@ Public Class 表示範囲選択Tests
         Dim obj項目名管理 As New C項目名管理
         Assert.True(obj項目名管理.項目名検索("22", ""), obj項目名管理.エラー内容)
         Using frm As New frm表示範囲選択 With {.閲覧範囲選択区分 = "2", .入力可 = True}
-            画面表示(frm)
+            表示(frm)
             With frm.elt表示範囲
                 '横のスクロールバーが出ても最後の行まで見える行数で折り返し、次の組は範囲名だけを見せる
                 Assert.InRange(.MaxRows * .Rows(0).Height + Windows.Forms.SystemInformation.HorizontalScrollBarHeight, 1, .Height)

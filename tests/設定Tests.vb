@@ -1,21 +1,8 @@
 ''' <summary>詳細設定・取込設定（frm詳細設定、frm取込設定 と C詳細設定管理・CIni情報・Cホストデータ管理）</summary>
 Public Class 設定Tests
 
-    Private Const 非公開 As System.Reflection.BindingFlags = System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance
-
     Public Sub New()
         テスト環境.準備()
-    End Sub
-
-    ''' <summary>フォームの Private なメソッドを呼びます（ByRef の引数は obj引数 に戻ります）。</summary>
-    Private Shared Function 呼出(ByVal frm As Object, ByVal str名前 As String, ByVal ParamArray obj引数() As Object) As Object
-        Return frm.GetType().GetMethod(str名前, 非公開).Invoke(frm, obj引数)
-    End Function
-
-    Private Shared Sub ログイン(ByVal strユーザー As String)
-        Dim objユーザー管理 As New Cユーザー管理
-        Assert.True(objユーザー管理.ユーザー検索(strユーザー, strユーザー), objユーザー管理.エラー内容)
-        gobjユーザー = objユーザー管理.ユーザー(0)
     End Sub
 
     <Fact>

@@ -19,7 +19,7 @@ Public Class 項目名登録Tests
     ''' <summary>項目名登録画面を開いて種別 T3 を選びます。</summary>
     Private Shared Function 種別T3の画面() As frm項目名登録
         Dim frm As New frm項目名登録
-        画面表示(frm)
+        表示(frm)
         frm.cbo種別.SelectedValue = "T3"
         Return frm
     End Function
@@ -32,12 +32,12 @@ Public Class 項目名登録Tests
     Private Shared Sub 入力(ByVal frm As frm項目名登録, ByVal intCol As Integer, ByVal intRow As Integer, ByVal strValue As String)
         frm.elt項目名(intCol, intRow).Value = strValue
         frm.elt項目名.ActivePosition = New GrapeCity.Win.ElTabelle.Position(intCol, intRow)
-        非公開呼出し(frm, "elt項目名_ValueChanged", frm.elt項目名, 値変更(intCol, intRow))
+        呼出(frm, "elt項目名_ValueChanged", frm.elt項目名, 値変更(intCol, intRow))
     End Sub
 
     <Fact>
     Public Sub 更新できる利用者が最後の行に足した項目は登録され開き直すと見える()
-        利用者("admin")
+        ログイン("admin")
         Using frm As frm項目名登録 = 種別T3の画面()
             Assert.Equal({"01", "02", ""}, 項目CD一覧(frm))
             入力(frm, col.項目CD, 2, "03")
@@ -53,7 +53,7 @@ Public Class 項目名登録Tests
 
     <Fact>
     Public Sub 参照だけの利用者は項目を変えられない()
-        利用者("user")
+        ログイン("user")
         Using frm As frm項目名登録 = 種別T3の画面()
             Assert.False(frm.cmd登録.Enabled)
             Assert.Equal(CInt(EturanKanri.EditType.内部編集), CInt(frm.elt項目名.EditType))
@@ -65,7 +65,7 @@ Public Class 項目名登録Tests
 
     <Fact>
     Public Sub 名前のない項目や重なるコードは登録せずコードのない行は確認のうえ除く()
-        利用者("admin")
+        ログイン("admin")
         Using frm As frm項目名登録 = 種別T3の画面()
             入力(frm, col.項目名, 0, "項目一改")
             入力(frm, col.項目CD, 2, "03")
@@ -78,7 +78,7 @@ Public Class 項目名登録Tests
 
             入力(frm, col.項目CD, 2, "")
             Dim str確認 As String = "項目コードが未入力の行のデータは登録されません。" & vbNewLine & "項目コードが入力されている行のデータのみ登録します。よろしいですか？"
-            Assert.Equal({str確認}, メッセージ応答(AddressOf frm.cmd登録.PerformClick, Windows.Forms.DialogResult.Cancel))
+            Assert.Equal({str確認}, メッセージ応答(AddressOf frm.cmd登録.PerformClick, DialogResult.Cancel))
             Assert.Equal({"01:項目一", "02:項目二"}, 登録済の項目())
             Assert.Equal({str確認, "項目名データを登録しました。"}, メッセージ応答(AddressOf frm.cmd登録.PerformClick))
         End Using
