@@ -456,10 +456,12 @@ Friend Class Cホスト項目設定管理
         ' A fresh error array is made for each record, sized to the input columns.
         ReDim str項目別エラー(str項目別データ.Length - 1)
         For intI = 0 To m項目別設定情報.GetUpperBound(0)
-            ' Input with fewer columns than the layout stops early. Extra input columns are
-            ' ignored.
+            ' Each record's values and errors are its own: the columns a record lacks (input with
+            ' fewer columns than the layout) stay empty. Extra input columns are ignored.
+            m項目別設定情報(intI).str取込値 = ""
+            m項目別設定情報(intI).strエラー = Nothing
             If str項目別データ.GetUpperBound(0) < intI Then
-                Exit For
+                Continue For
             End If
 
             With m項目別設定情報(intI)

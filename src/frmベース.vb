@@ -50,4 +50,25 @@ Public Class frmベース
 
     End Sub
 
+    ''' <summary>
+    ''' コンボに選択肢（表示名と値を交互に並べたもの）を設定し、値が str値 の選択肢を選びます。
+    ''' どの選択肢でもない値のときは何も選びません。
+    ''' </summary>
+    Protected Sub コンボ設定(ByVal cbo As ComboBox, ByVal str値 As String, ByVal ParamArray str選択肢() As String)
+        Dim obj As New Cコンボアイテム
+        For i As Integer = 0 To str選択肢.GetUpperBound(0) Step 2
+            obj.アイテム追加(str選択肢(i), str選択肢(i + 1))
+        Next
+        obj.コンボ設定(cbo)
+        cbo.SelectedValue = str値
+    End Sub
+
+    ''' <summary>
+    ''' 選ばれている選択肢の値。何も選ばれていなければ str元の値 のままにします。
+    ''' </summary>
+    Protected Function コンボ値(ByVal cbo As ComboBox, ByVal str元の値 As String) As String
+        If cbo.SelectedIndex < 0 Then Return str元の値
+        Return cbo.SelectedValue.ToString
+    End Function
+
 End Class

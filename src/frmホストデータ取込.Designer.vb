@@ -1,44 +1,44 @@
 Partial Class frmホストデータ取込
 
-    Friend WithEvents rdo名簿データ As System.Windows.Forms.RadioButton
-    Friend WithEvents rdo異動データ As System.Windows.Forms.RadioButton
+    Friend WithEvents opt名簿データ As System.Windows.Forms.RadioButton
+    Friend WithEvents opt異動データ As System.Windows.Forms.RadioButton
     Friend WithEvents lbl名簿登録日 As System.Windows.Forms.Label
     Friend WithEvents dtp名簿登録日 As System.Windows.Forms.DateTimePicker
     Friend WithEvents lbl登録区分 As System.Windows.Forms.Label
-    Friend WithEvents cmb登録区分 As System.Windows.Forms.ComboBox
+    Friend WithEvents cbo登録区分 As System.Windows.Forms.ComboBox
     Friend WithEvents cmd取込実行 As System.Windows.Forms.Button
     Friend WithEvents cmd戻る As System.Windows.Forms.Button
 
     Private Sub InitializeComponent()
-        Me.rdo名簿データ = New System.Windows.Forms.RadioButton
-        Me.rdo異動データ = New System.Windows.Forms.RadioButton
+        Me.opt名簿データ = New System.Windows.Forms.RadioButton
+        Me.opt異動データ = New System.Windows.Forms.RadioButton
         Me.lbl名簿登録日 = New System.Windows.Forms.Label
         Me.dtp名簿登録日 = New System.Windows.Forms.DateTimePicker
         Me.lbl登録区分 = New System.Windows.Forms.Label
-        Me.cmb登録区分 = New System.Windows.Forms.ComboBox
+        Me.cbo登録区分 = New System.Windows.Forms.ComboBox
         Me.cmd取込実行 = New System.Windows.Forms.Button
         Me.cmd戻る = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
-        'rdo名簿データ
+        'opt名簿データ
         '
-        Me.rdo名簿データ.Checked = True
-        Me.rdo名簿データ.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.rdo名簿データ.Location = New System.Drawing.Point(25, 25)
-        Me.rdo名簿データ.Name = "rdo名簿データ"
-        Me.rdo名簿データ.Size = New System.Drawing.Size(200, 26)
-        Me.rdo名簿データ.TabIndex = 0
-        Me.rdo名簿データ.TabStop = True
-        Me.rdo名簿データ.Text = "名簿データ（新規登録）"
+        Me.opt名簿データ.Checked = True
+        Me.opt名簿データ.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.opt名簿データ.Location = New System.Drawing.Point(25, 25)
+        Me.opt名簿データ.Name = "opt名簿データ"
+        Me.opt名簿データ.Size = New System.Drawing.Size(200, 26)
+        Me.opt名簿データ.TabIndex = 0
+        Me.opt名簿データ.TabStop = True
+        Me.opt名簿データ.Text = "名簿データ（新規登録）"
         '
-        'rdo異動データ
+        'opt異動データ
         '
-        Me.rdo異動データ.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.rdo異動データ.Location = New System.Drawing.Point(240, 25)
-        Me.rdo異動データ.Name = "rdo異動データ"
-        Me.rdo異動データ.Size = New System.Drawing.Size(200, 26)
-        Me.rdo異動データ.TabIndex = 1
-        Me.rdo異動データ.Text = "異動データ"
+        Me.opt異動データ.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.opt異動データ.Location = New System.Drawing.Point(240, 25)
+        Me.opt異動データ.Name = "opt異動データ"
+        Me.opt異動データ.Size = New System.Drawing.Size(200, 26)
+        Me.opt異動データ.TabIndex = 1
+        Me.opt異動データ.Text = "異動データ"
         '
         'lbl名簿登録日
         '
@@ -70,14 +70,14 @@ Partial Class frmホストデータ取込
         Me.lbl登録区分.Text = "登録区分"
         Me.lbl登録区分.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'cmb登録区分
+        'cbo登録区分
         '
-        Me.cmb登録区分.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cmb登録区分.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.cmb登録区分.Location = New System.Drawing.Point(140, 110)
-        Me.cmb登録区分.Name = "cmb登録区分"
-        Me.cmb登録区分.Size = New System.Drawing.Size(166, 23)
-        Me.cmb登録区分.TabIndex = 3
+        Me.cbo登録区分.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cbo登録区分.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.cbo登録区分.Location = New System.Drawing.Point(140, 110)
+        Me.cbo登録区分.Name = "cbo登録区分"
+        Me.cbo登録区分.Size = New System.Drawing.Size(166, 23)
+        Me.cbo登録区分.TabIndex = 3
         '
         'cmd取込実行
         '
@@ -120,12 +120,12 @@ Partial Class frmホストデータ取込
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(188, Byte), Integer), CType(CType(215, Byte), Integer), CType(CType(238, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(473, 240)
-        Me.Controls.Add(Me.rdo名簿データ)
-        Me.Controls.Add(Me.rdo異動データ)
+        Me.Controls.Add(Me.opt名簿データ)
+        Me.Controls.Add(Me.opt異動データ)
         Me.Controls.Add(Me.lbl名簿登録日)
         Me.Controls.Add(Me.dtp名簿登録日)
         Me.Controls.Add(Me.lbl登録区分)
-        Me.Controls.Add(Me.cmb登録区分)
+        Me.Controls.Add(Me.cbo登録区分)
         Me.Controls.Add(Me.cmd取込実行)
         Me.Controls.Add(Me.cmd戻る)
         Me.MaximizeBox = False

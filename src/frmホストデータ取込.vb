@@ -28,7 +28,7 @@ Public Class frmホストデータ取込
             .アイテム追加("定時登録", C選挙人台帳管理.登録区分_定時登録)
             .アイテム追加("選挙時登録", C選挙人台帳管理.登録区分_選挙時登録)
             .アイテム追加("補正登録", C選挙人台帳管理.登録区分_補正登録)
-            .コンボ設定(Me.cmb登録区分)
+            .コンボ設定(Me.cbo登録区分)
         End With
 
         '更新権限のあるユーザーだけ取込できる
@@ -43,9 +43,9 @@ Public Class frmホストデータ取込
     ''' <summary>
     ''' 異動データは最新の台帳ＤＢに反映するので、名簿登録日と登録区分は使わない。
     ''' </summary>
-    Private Sub rdo異動データ_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rdo異動データ.CheckedChanged
-        Me.dtp名簿登録日.Enabled = Not Me.rdo異動データ.Checked
-        Me.cmb登録区分.Enabled = Not Me.rdo異動データ.Checked
+    Private Sub opt異動データ_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles opt異動データ.CheckedChanged
+        Me.dtp名簿登録日.Enabled = Not Me.opt異動データ.Checked
+        Me.cbo登録区分.Enabled = Not Me.opt異動データ.Checked
     End Sub
 
     Private Sub cmd取込実行_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd取込実行.Click
@@ -54,7 +54,7 @@ Public Class frmホストデータ取込
         Dim str名簿登録日 As String
         Dim strメッセージ As String
         Dim blnデータ有無 As Boolean = False
-        Dim bln異動データ As Boolean = Me.rdo異動データ.Checked
+        Dim bln異動データ As Boolean = Me.opt異動データ.Checked
         Dim blnResult As Boolean
 
         'ホストデータファイルの選択
@@ -279,7 +279,7 @@ Public Class frmホストデータ取込
 
         With obj名簿登録状況
             .名簿登録日 = Me.dtp名簿登録日.Value.ToString("yyyy/MM/dd")
-            .登録区分 = Me.cmb登録区分.SelectedValue.ToString
+            .登録区分 = Me.cbo登録区分.SelectedValue.ToString
             .取り込み元 = C選挙人台帳管理.取り込み元_ホスト
         End With
 

@@ -22,8 +22,8 @@ Partial Class frm取込設定
         Me.lbl住所１分割 = New System.Windows.Forms.Label
         Me.cbo住所１分割 = New System.Windows.Forms.ComboBox
         Me.grp取込項目 = New System.Windows.Forms.GroupBox
-        Me.rdo新規用 = New System.Windows.Forms.RadioButton
-        Me.rdo異動用 = New System.Windows.Forms.RadioButton
+        Me.opt新規用 = New System.Windows.Forms.RadioButton
+        Me.opt異動用 = New System.Windows.Forms.RadioButton
         Me.elt取込項目 = New GrapeCity.Win.ElTabelle.Sheet
         Me.cmd登録 = New System.Windows.Forms.Button
         Me.cmd戻る = New System.Windows.Forms.Button
@@ -168,8 +168,8 @@ Partial Class frm取込設定
         '
         'grp取込項目
         '
-        Me.grp取込項目.Controls.Add(Me.rdo新規用)
-        Me.grp取込項目.Controls.Add(Me.rdo異動用)
+        Me.grp取込項目.Controls.Add(Me.opt新規用)
+        Me.grp取込項目.Controls.Add(Me.opt異動用)
         Me.grp取込項目.Controls.Add(Me.elt取込項目)
         Me.grp取込項目.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.grp取込項目.Location = New System.Drawing.Point(12, 170)
@@ -179,25 +179,25 @@ Partial Class frm取込設定
         Me.grp取込項目.TabStop = False
         Me.grp取込項目.Text = "取込項目"
         '
-        'rdo新規用
+        'opt新規用
         '
-        Me.rdo新規用.AutoSize = True
-        Me.rdo新規用.Checked = True
-        Me.rdo新規用.Location = New System.Drawing.Point(12, 26)
-        Me.rdo新規用.Name = "rdo新規用"
-        Me.rdo新規用.TabIndex = 14
-        Me.rdo新規用.TabStop = True
-        Me.rdo新規用.Text = "新規用"
-        Me.rdo新規用.UseVisualStyleBackColor = True
+        Me.opt新規用.AutoSize = True
+        Me.opt新規用.Checked = True
+        Me.opt新規用.Location = New System.Drawing.Point(12, 26)
+        Me.opt新規用.Name = "opt新規用"
+        Me.opt新規用.TabIndex = 14
+        Me.opt新規用.TabStop = True
+        Me.opt新規用.Text = "新規用"
+        Me.opt新規用.UseVisualStyleBackColor = True
         '
-        'rdo異動用
+        'opt異動用
         '
-        Me.rdo異動用.AutoSize = True
-        Me.rdo異動用.Location = New System.Drawing.Point(120, 26)
-        Me.rdo異動用.Name = "rdo異動用"
-        Me.rdo異動用.TabIndex = 15
-        Me.rdo異動用.Text = "異動用"
-        Me.rdo異動用.UseVisualStyleBackColor = True
+        Me.opt異動用.AutoSize = True
+        Me.opt異動用.Location = New System.Drawing.Point(120, 26)
+        Me.opt異動用.Name = "opt異動用"
+        Me.opt異動用.TabIndex = 15
+        Me.opt異動用.Text = "異動用"
+        Me.opt異動用.UseVisualStyleBackColor = True
         '
         'elt取込項目
         '
@@ -280,8 +280,8 @@ Partial Class frm取込設定
     Friend WithEvents lbl住所１分割 As System.Windows.Forms.Label
     Friend WithEvents cbo住所１分割 As System.Windows.Forms.ComboBox
     Friend WithEvents grp取込項目 As System.Windows.Forms.GroupBox
-    Friend WithEvents rdo新規用 As System.Windows.Forms.RadioButton
-    Friend WithEvents rdo異動用 As System.Windows.Forms.RadioButton
+    Friend WithEvents opt新規用 As System.Windows.Forms.RadioButton
+    Friend WithEvents opt異動用 As System.Windows.Forms.RadioButton
     Friend WithEvents elt取込項目 As GrapeCity.Win.ElTabelle.Sheet
     Friend WithEvents cmd登録 As System.Windows.Forms.Button
     Friend WithEvents cmd戻る As System.Windows.Forms.Button

@@ -52,13 +52,13 @@ Public Class frm取込設定
     ''' <summary>
     ''' 新規用・異動用の切り替え。画面表示前（デザイナの設定）では何もしません。
     ''' </summary>
-    Private Sub rdo新規用_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rdo新規用.CheckedChanged
+    Private Sub opt新規用_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles opt新規用.CheckedChanged
         Dim strメッセージ As String = ""
 
         If mobjホストデータ管理 Is Nothing Then Exit Sub
 
         Me.Cursor = Cursors.WaitCursor
-        If 取込項目表示(rdo新規用.Checked, strメッセージ) = False Then
+        If 取込項目表示(opt新規用.Checked, strメッセージ) = False Then
             Me.Cursor = Cursors.Default
             メッセージ表示_エラー(strメッセージ, "")
         End If
@@ -113,7 +113,7 @@ Public Class frm取込設定
             コンボ設定(cbo住所１分割, .住所１分割, "分割しない", Cホストデータ管理.設定_なし, "分割する", Cホストデータ管理.設定_あり)
         End With
 
-        取込設定表示 = 取込項目表示(rdo新規用.Checked, strメッセージ)
+        取込設定表示 = 取込項目表示(opt新規用.Checked, strメッセージ)
     End Function
 
     ''' <summary>
@@ -238,27 +238,6 @@ Public Class frm取込設定
                 Exit For
             End If
         Next
-    End Function
-
-    ''' <summary>
-    ''' コンボに選択肢（表示名と値を交互に並べたもの）を設定し、値が str値 の選択肢を選びます。
-    ''' どの選択肢でもない値のときは何も選びません。
-    ''' </summary>
-    Private Sub コンボ設定(ByVal cbo As ComboBox, ByVal str値 As String, ByVal ParamArray str選択肢() As String)
-        Dim obj As New Cコンボアイテム
-        For i As Integer = 0 To str選択肢.GetUpperBound(0) Step 2
-            obj.アイテム追加(str選択肢(i), str選択肢(i + 1))
-        Next
-        obj.コンボ設定(cbo)
-        cbo.SelectedValue = str値
-    End Sub
-
-    ''' <summary>
-    ''' 選ばれている選択肢の値。何も選ばれていなければ str元の値 のままにします。
-    ''' </summary>
-    Private Function コンボ値(ByVal cbo As ComboBox, ByVal str元の値 As String) As String
-        If cbo.SelectedIndex < 0 Then Return str元の値
-        Return cbo.SelectedValue.ToString
     End Function
 
 End Class

@@ -3,8 +3,8 @@ Partial Class frm帳票
     Inherits EturanKanri.frmベース
 
     Private Sub InitializeComponent()
-        Me.rdo選挙人名簿閲覧状況一覧 = New System.Windows.Forms.RadioButton
-        Me.rdo公示用閲覧状況一覧 = New System.Windows.Forms.RadioButton
+        Me.opt選挙人名簿閲覧状況一覧 = New System.Windows.Forms.RadioButton
+        Me.opt公示用閲覧状況一覧 = New System.Windows.Forms.RadioButton
         Me.Label1 = New System.Windows.Forms.Label
         Me.txt日付開始 = New System.Windows.Forms.TextBox
         Me.Label2 = New System.Windows.Forms.Label
@@ -17,29 +17,29 @@ Partial Class frm帳票
         Me.cmd戻る = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
-        'rdo選挙人名簿閲覧状況一覧
+        'opt選挙人名簿閲覧状況一覧
         '
-        Me.rdo選挙人名簿閲覧状況一覧.AutoSize = True
-        Me.rdo選挙人名簿閲覧状況一覧.Checked = True
-        Me.rdo選挙人名簿閲覧状況一覧.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.rdo選挙人名簿閲覧状況一覧.Location = New System.Drawing.Point(20, 20)
-        Me.rdo選挙人名簿閲覧状況一覧.Name = "rdo選挙人名簿閲覧状況一覧"
-        Me.rdo選挙人名簿閲覧状況一覧.Size = New System.Drawing.Size(200, 20)
-        Me.rdo選挙人名簿閲覧状況一覧.TabIndex = 0
-        Me.rdo選挙人名簿閲覧状況一覧.TabStop = True
-        Me.rdo選挙人名簿閲覧状況一覧.Text = "選挙人名簿閲覧状況一覧"
-        Me.rdo選挙人名簿閲覧状況一覧.UseVisualStyleBackColor = True
+        Me.opt選挙人名簿閲覧状況一覧.AutoSize = True
+        Me.opt選挙人名簿閲覧状況一覧.Checked = True
+        Me.opt選挙人名簿閲覧状況一覧.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.opt選挙人名簿閲覧状況一覧.Location = New System.Drawing.Point(20, 20)
+        Me.opt選挙人名簿閲覧状況一覧.Name = "opt選挙人名簿閲覧状況一覧"
+        Me.opt選挙人名簿閲覧状況一覧.Size = New System.Drawing.Size(200, 20)
+        Me.opt選挙人名簿閲覧状況一覧.TabIndex = 0
+        Me.opt選挙人名簿閲覧状況一覧.TabStop = True
+        Me.opt選挙人名簿閲覧状況一覧.Text = "選挙人名簿閲覧状況一覧"
+        Me.opt選挙人名簿閲覧状況一覧.UseVisualStyleBackColor = True
         '
-        'rdo公示用閲覧状況一覧
+        'opt公示用閲覧状況一覧
         '
-        Me.rdo公示用閲覧状況一覧.AutoSize = True
-        Me.rdo公示用閲覧状況一覧.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.rdo公示用閲覧状況一覧.Location = New System.Drawing.Point(260, 20)
-        Me.rdo公示用閲覧状況一覧.Name = "rdo公示用閲覧状況一覧"
-        Me.rdo公示用閲覧状況一覧.Size = New System.Drawing.Size(200, 20)
-        Me.rdo公示用閲覧状況一覧.TabIndex = 1
-        Me.rdo公示用閲覧状況一覧.Text = "公示用閲覧状況一覧"
-        Me.rdo公示用閲覧状況一覧.UseVisualStyleBackColor = True
+        Me.opt公示用閲覧状況一覧.AutoSize = True
+        Me.opt公示用閲覧状況一覧.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.opt公示用閲覧状況一覧.Location = New System.Drawing.Point(260, 20)
+        Me.opt公示用閲覧状況一覧.Name = "opt公示用閲覧状況一覧"
+        Me.opt公示用閲覧状況一覧.Size = New System.Drawing.Size(200, 20)
+        Me.opt公示用閲覧状況一覧.TabIndex = 1
+        Me.opt公示用閲覧状況一覧.Text = "公示用閲覧状況一覧"
+        Me.opt公示用閲覧状況一覧.UseVisualStyleBackColor = True
         '
         'Label1
         '
@@ -194,8 +194,8 @@ Partial Class frm帳票
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.txt日付開始)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.rdo公示用閲覧状況一覧)
-        Me.Controls.Add(Me.rdo選挙人名簿閲覧状況一覧)
+        Me.Controls.Add(Me.opt公示用閲覧状況一覧)
+        Me.Controls.Add(Me.opt選挙人名簿閲覧状況一覧)
         Me.Name = "frm帳票"
         Me.Text = "帳票"
         Me.ResumeLayout(False)
@@ -203,8 +203,8 @@ Partial Class frm帳票
 
     End Sub
 
-    Friend WithEvents rdo選挙人名簿閲覧状況一覧 As System.Windows.Forms.RadioButton
-    Friend WithEvents rdo公示用閲覧状況一覧 As System.Windows.Forms.RadioButton
+    Friend WithEvents opt選挙人名簿閲覧状況一覧 As System.Windows.Forms.RadioButton
+    Friend WithEvents opt公示用閲覧状況一覧 As System.Windows.Forms.RadioButton
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents txt日付開始 As System.Windows.Forms.TextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label

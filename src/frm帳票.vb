@@ -29,8 +29,8 @@ Public Class frm帳票
     ''' <summary>
     ''' 公示日は公示用閲覧状況一覧のときだけ入力できます。
     ''' </summary>
-    Private Sub rdo公示用閲覧状況一覧_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdo公示用閲覧状況一覧.CheckedChanged
-        txt公示日.Enabled = rdo公示用閲覧状況一覧.Checked
+    Private Sub opt公示用閲覧状況一覧_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opt公示用閲覧状況一覧.CheckedChanged
+        txt公示日.Enabled = opt公示用閲覧状況一覧.Checked
     End Sub
 
     Private Sub cmd印刷_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd印刷.Click
@@ -152,7 +152,7 @@ Public Class frm帳票
         End If
 
         '公示日は公示用閲覧状況一覧のときだけ
-        If strメッセージ = "" And rdo公示用閲覧状況一覧.Checked Then
+        If strメッセージ = "" And opt公示用閲覧状況一覧.Checked Then
             With txt公示日
                 str公示日 = .Text.Trim
                 If Not C日付.TryParse(str公示日, dat日付) Then
@@ -198,7 +198,7 @@ Public Class frm帳票
             End If
         End With
 
-        If rdo公示用閲覧状況一覧.Checked Then
+        If opt公示用閲覧状況一覧.Checked Then
             mobj帳票 = 公示用設定(obj閲覧ログ管理, str閲覧日開始, str閲覧日終了, str公示日)
         Else
             mobj帳票 = 名簿閲覧状況一覧設定(obj閲覧ログ管理, str閲覧日開始, str閲覧日終了)

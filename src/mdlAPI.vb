@@ -2,8 +2,8 @@ Imports System.Runtime.InteropServices
 Imports System.Text
 
 Module mdlAPI
-    ' KERNEL32.DLL は Mono では読み込めないため、下の Declare は Windows でだけ有効です。
-    ' それ以外では stubs の KERNEL32 モジュール(同じ名前と引数)が呼ばれます。
+    ' KERNEL32.DLL は Mono では読み込めないため、下の Declare はコンパイルしません（WINDOWS はどこでも定義していません）。
+    ' ここでは stubs の KERNEL32 モジュール(同じ名前と引数)がその代わりに呼ばれます。
 #If WINDOWS Then
     Public Declare Auto Function GetPrivateProfileString Lib "KERNEL32.DLL" _
         (ByVal lpAppName As String, _

@@ -1,10 +1,7 @@
-'--------------------------------------------------------------------------
-' Stand-in for : Excel（Microsoft Excel のオートメーション。Cエクセルアプリが呼ぶ Excel.*）
-' Content      : Excel はホストのプログラムなので、ここでは素朴な代わりとする。
-'              : Workbooks.Open はブックを NPOI で実際に開く（ないファイルや壊れたファイルは
-'              : 例外になる）。PrintOut / PrintPreview は印刷する内容（ファイル、シート、行）を
-'              : 標準出力に書く。ウィンドウは持たない。
-'--------------------------------------------------------------------------
+' Stands in for Excel (the Microsoft Excel automation, the Excel.* members Cエクセルアプリ calls).
+' Excel is a host program, so this is a plain stand-in: Workbooks.Open opens the workbook for real
+' with NPOI (a missing or broken file throws), and PrintOut / PrintPreview write what would be
+' printed (file, sheets, rows) to standard output. It has no window.
 Imports System.IO
 Imports NPOI.SS.UserModel
 

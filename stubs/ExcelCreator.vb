@@ -1,9 +1,6 @@
-'--------------------------------------------------------------------------
-' Stand-in for : ExcelCreator.XlsCreator (帳票作成コンポーネント)
-' Content      : 帳票クラス（C帳票_共通部、C帳票_公示用、C帳票_名簿閲覧状況一覧表）が呼ぶ
-'              : メンバーだけを、NPOI の HSSF（.xls）に引き渡して実装する。
-'              : 雛型（.dat、中身は .xls）の "**名前" と書かれたセルを変数セルとして扱う。
-'--------------------------------------------------------------------------
+' Stands in for ExcelCreator.XlsCreator (the report-making component). Only the members the report
+' classes (C帳票_共通部, C帳票_公示用, C帳票_名簿閲覧状況一覧表) call, handed on to NPOI's HSSF (.xls).
+' A template (.dat, an .xls inside) treats the cells that read "**name" as variable cells.
 Imports System.Drawing
 Imports System.IO
 Imports NPOI.HSSF.UserModel

@@ -1,5 +1,5 @@
-' Stands in for the KERNEL32.DLL profile (ini file) functions that src/mdlAPI.vb declares:
-' GetPrivateProfileString, WritePrivateProfileString, GetPrivateProfileSection, GetLastError.
+' Stands in for the KERNEL32.DLL profile (ini file) functions that src/mdlAPI.vb declares and
+' CIni情報 calls: GetPrivateProfileString (StringBuilder), WritePrivateProfileString, GetLastError.
 ' Same names and signatures, in the global namespace, so CIni情報's calls reach them unchanged.
 ' The ini file is read and written in managed code: Shift-JIS (CP932) as Windows writes it for a
 ' Japanese system, unless the file starts with a byte order mark.
@@ -17,23 +17,8 @@ Public Module KERNEL32
     Private mintLastError As Integer
 
     ''' <summary>
-    ''' 値を lpReturnedString に返す（先頭から、値と終端の Chr(0) を書く）。
-    ''' 戻り値は書いた文字数（終端を除く）。値は nSize - 1 文字で切る。
-    ''' 見つからなければ lpDefault（末尾の空白を除く）。
-    ''' </summary>
-    Public Function GetPrivateProfileString(ByVal lpAppName As String,
-                                            ByVal lpKeyName As String,
-                                            ByVal lpDefault As String,
-                                            ByRef lpReturnedString As String,
-                                            ByVal nSize As Integer,
-                                            ByVal lpFileName As String) As Integer
-        Dim str値 As String = 値取得(lpAppName, lpKeyName, lpDefault, nSize, lpFileName)
-        lpReturnedString = バッファ書込(lpReturnedString, str値)
-        Return str値.Length
-    End Function
-
-    ''' <summary>
-    ''' StringBuilder 版。内容を値で置き換える。戻り値は文字数（終端を除く）。
+    ''' lpReturnedString の内容を値で置き換える。戻り値は文字数（終端を除く）。
+    ''' 値は nSize - 1 文字で切る。見つからなければ lpDefault（末尾の空白を除く）。
     ''' </summary>
     Public Function GetPrivateProfileString(ByVal lpAppName As String,
                                             ByVal lpKeyName As String,
@@ -49,7 +34,6 @@ Public Module KERNEL32
 
     ''' <summary>
     ''' キーに値を書く。ファイル・セクション・キーが無ければ作る。
-    ''' lpString が Nothing ならキーを、lpKeyName が Nothing ならセクションを消す。
     ''' 成功なら 0 以外、失敗なら 0（GetLastError で理由）。
     ''' </summary>
     Public Function WritePrivateProfileString(ByVal lpApplicationName As String,
@@ -64,18 +48,12 @@ Public Module KERNEL32
             Dim int終了 As Integer
             Dim blnセクション有 As Boolean = セクション検索(lst行, lpApplicationName, int開始, int終了)
 
-            If lpKeyName Is Nothing Then
-                If blnセクション有 Then lst行.RemoveRange(int開始 - 1, int終了 - int開始 + 1)
-            ElseIf Not blnセクション有 Then
-                If lpString IsNot Nothing Then
-                    lst行.Add("[" & lpApplicationName & "]")
-                    lst行.Add(lpKeyName & "=" & lpString)
-                End If
+            If Not blnセクション有 Then
+                lst行.Add("[" & lpApplicationName & "]")
+                lst行.Add(lpKeyName & "=" & lpString)
             Else
                 Dim int行 As Integer = キー検索(lst行, int開始, int終了, lpKeyName)
-                If lpString Is Nothing Then
-                    If int行 >= 0 Then lst行.RemoveAt(int行)
-                ElseIf int行 >= 0 Then
+                If int行 >= 0 Then
                     lst行(int行) = lpKeyName & "=" & lpString
                 Else
                     ' セクションの最後の空行でない行の後ろに足す。
@@ -87,7 +65,7 @@ Public Module KERNEL32
                 End If
             End If
 
-            Using sw As New StreamWriter(パス変換(lpFileName), False, objEncoding)
+            Using sw As New StreamWriter(lpFileName, False, objEncoding)
                 For Each str行 As String In lst行
                     sw.Write(str行 & vbCrLf)
                 Next
@@ -98,39 +76,6 @@ Public Module KERNEL32
             mintLastError = エラーコード(ex)
             Return 0
         End Try
-    End Function
-
-    ''' <summary>
-    ''' セクションの全行を "キー=値" Chr(0) … Chr(0) Chr(0) の形で返す。
-    ''' 戻り値は書いた文字数（最後の Chr(0) を除く）。
-    ''' </summary>
-    Public Function GetPrivateProfileSection(ByVal lpAppName As String,
-                                             ByRef lpReturnedString As String,
-                                             ByVal nSize As Integer,
-                                             ByVal lpFileName As String) As Integer
-        Dim sb As New StringBuilder
-        Dim lst行 As List(Of String) = Nothing
-        Try
-            lst行 = ファイル読込(lpFileName, Nothing)
-            mintLastError = If(lst行 Is Nothing, ERROR_FILE_NOT_FOUND, ERROR_SUCCESS)
-        Catch ex As Exception
-            mintLastError = エラーコード(ex)
-        End Try
-        Dim int開始 As Integer
-        Dim int終了 As Integer
-        If lst行 IsNot Nothing AndAlso セクション検索(lst行, lpAppName, int開始, int終了) Then
-            For i As Integer = int開始 To int終了
-                Dim str行 As String = lst行(i).Trim
-                If str行 <> "" AndAlso Not str行.StartsWith(";") Then
-                    ' 入り切らない行は入れない（最後の Chr(0) 2 つ分を残す）。
-                    If sb.Length + str行.Length + 2 > nSize Then Exit For
-                    sb.Append(str行).Append(ChrW(0))
-                End If
-            Next
-        End If
-        If sb.Length = 0 Then sb.Append(ChrW(0))
-        lpReturnedString = バッファ書込(lpReturnedString, sb.ToString)
-        Return If(sb.Length = 1, 0, sb.Length)
     End Function
 
     ''' <summary>
@@ -178,11 +123,10 @@ Public Module KERNEL32
     ''' objEncoding には、書き戻すときの文字コードを返す。
     ''' </summary>
     Private Function ファイル読込(ByVal strファイル As String, ByRef objEncoding As Encoding) As List(Of String)
-        Dim strパス As String = パス変換(strファイル)
         objEncoding = Encoding.GetEncoding(932)
-        If Not File.Exists(strパス) Then Return Nothing
+        If Not File.Exists(strファイル) Then Return Nothing
         Dim lst行 As New List(Of String)
-        Using sr As New StreamReader(strパス, objEncoding, True)
+        Using sr As New StreamReader(strファイル, objEncoding, True)
             Dim str行 As String = sr.ReadLine()
             Do While str行 IsNot Nothing
                 lst行.Add(str行)
@@ -228,27 +172,6 @@ Public Module KERNEL32
             End If
         Next
         Return -1
-    End Function
-
-    ''' <summary>
-    ''' 呼び出し側の文字列バッファに、Windows と同じく先頭から値と Chr(0) を書いた文字列を返す。
-    ''' </summary>
-    Private Function バッファ書込(ByVal strバッファ As String, ByVal str値 As String) As String
-        Dim str結果 As String = str値 & ChrW(0)
-        If strバッファ IsNot Nothing AndAlso strバッファ.Length > str結果.Length Then
-            str結果 &= strバッファ.Substring(str結果.Length)
-        End If
-        Return str結果
-    End Function
-
-    ''' <summary>
-    ''' プログラムは "\" でパスをつなぐので、"\" を区切りとしない OS では区切り文字に替える。
-    ''' </summary>
-    Private Function パス変換(ByVal strパス As String) As String
-        If Path.DirectorySeparatorChar <> "\"c Then
-            Return strパス.Replace("\"c, Path.DirectorySeparatorChar)
-        End If
-        Return strパス
     End Function
 
     Private Function エラーコード(ByVal ex As Exception) As Integer

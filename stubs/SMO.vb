@@ -190,18 +190,6 @@ Namespace Microsoft.SqlServer.Management.Smo
         Public ReadOnly Property Name As String
         Public ReadOnly Property DeviceType As DeviceType
 
-        ''' <summary>
-        ''' ファイルのパス（"\" でつないだパスを、"\" を区切りとしない OS の区切りにする）
-        ''' </summary>
-        Friend ReadOnly Property パス As String
-            Get
-                If Path.DirectorySeparatorChar <> "\"c Then
-                    Return Name.Replace("\"c, Path.DirectorySeparatorChar)
-                End If
-                Return Name
-            End Get
-        End Property
-
     End Class
 
     Public Class BackupDeviceList
@@ -317,7 +305,7 @@ Namespace Microsoft.SqlServer.Management.Smo
             If Devices.Count <> 1 OrElse Devices(0).DeviceType <> DeviceType.File Then
                 Throw New InvalidOperationException("バックアップファイルを 1 つ指定してください。")
             End If
-            Return File.ReadAllText(Devices(0).パス, Encoding.UTF8)
+            Return File.ReadAllText(Devices(0).Name, Encoding.UTF8)
         End Function
 
     End Class

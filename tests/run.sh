@@ -10,9 +10,16 @@ command -v xvfb-run >/dev/null || need="$need xvfb xauth"
 fc-list 2>/dev/null | grep -qi ipagothic || need="$need fonts-ipafont-gothic"
 [ -x /usr/lib/postgresql/15/bin/postgres ] || need="$need postgresql"
 fc-list 2>/dev/null | grep -qi "liberation sans" || need="$need fonts-liberation2"
+command -v locale-gen >/dev/null || need="$need locales"
 if [ -n "$need" ]; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
+fi
+# The Japanese locale (without it Mono writes Japanese text to standard output as "?")
+if ! locale -a 2>/dev/null | grep -qx "ja_JP.utf8"; then
+  sed -i 's/^# *\(ja_JP.UTF-8 UTF-8\)/\1/' /etc/locale.gen
+  grep -qx "ja_JP.UTF-8 UTF-8" /etc/locale.gen || echo "ja_JP.UTF-8 UTF-8" >> /etc/locale.gen
+  locale-gen >/dev/null
 fi
 pg_ctlcluster 15 main start 2>/dev/null || true
 bash src/db/setup.sh

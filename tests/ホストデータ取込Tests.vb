@@ -42,7 +42,7 @@ Public Class ホストデータ取込Tests
         Try
             Using frm As frmホストデータ取込 = 取込画面()
                 frm.dtp名簿登録日.Value = New Date(2024, 9, 1)
-                frm.cmb登録区分.SelectedIndex = 1
+                frm.cbo登録区分.SelectedIndex = 1
                 Assert.True(CBool(呼出(frm, "ホストデータ取込", ファイル("名簿.csv"), False)), CStr(値(frm, "mstrエラー内容")))
                 Assert.Equal(4, 値(frm, "mint取込件数"))
                 Assert.Equal(1, 値(frm, "mintエラー件数"))
@@ -194,6 +194,43 @@ Public Class ホストデータ取込Tests
             gobjIni情報.Import_LogOutput = str元
             obj名簿管理.台帳ＤＢ削除(980)
             テスト環境.SQL("DELETE FROM E_SENJYO WHERE j_renban = 980")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 項目の足りない行（漢字氏名で終わる 2 行目）は、足りない項目を空で登録する（前の行の値を持ち越さない）。
+    ''' </summary>
+    <Fact>
+    Public Sub 項目の足りない行は足りない項目を空で登録する()
+        Assert.True(gobjDB.DbBeginTrans(), gobjDB.エラー内容)
+        Try
+            Using frm As frmホストデータ取込 = 取込画面()
+                Assert.True(CBool(呼出(frm, "ホストデータ取込", ファイル("短い行.csv"), False)), CStr(値(frm, "mstrエラー内容")))
+                Assert.Equal(2, 値(frm, "mint取込件数"))
+            End Using
+            Assert.Equal({"000000000001 山田　太郎 19800101 本町一丁目 S0001 1", "000000000002 山田　花子    "},
+                         値一覧("SELECT d_kojin + ' ' + d_kanji + ' ' + IsNULL(d_bday, '') + ' ' + IsNULL(d_gad1, '') + ' ' + IsNULL(d_setai, '') + ' ' + IsNULL(d_zok, '') AS 値 FROM E_SENDAI ORDER BY d_kojin"))
+        Finally
+            gobjDB.DbRollbackTrans()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 同じ列のエラーでも、ログには行ごとにその行のエラーだけを書く（1 行目の性別はコード未登録、2 行目は空）。
+    ''' </summary>
+    <Fact>
+    Public Sub 同じ列のエラーはその行のものだけをログに書く()
+        Assert.True(gobjDB.DbBeginTrans(), gobjDB.エラー内容)
+        Try
+            Using frm As frmホストデータ取込 = 取込画面()
+                Assert.True(CBool(呼出(frm, "ホストデータ取込", ファイル("同じ列のエラー.csv"), False)), CStr(値(frm, "mstrエラー内容")))
+                Assert.Equal(2, 値(frm, "mintエラー件数"))
+            End Using
+            Dim strログ As String = ログ()
+            Assert.Contains("列:5" & vbTab & "データ「9」" & vbTab & "エラー内容「コードが登録されていません。」", strログ)
+            Assert.Contains("列:5" & vbTab & "データ「」" & vbTab & "エラー内容「必須項目が設定されていません。」", strログ)
+        Finally
+            gobjDB.DbRollbackTrans()
         End Try
     End Sub
 

@@ -101,6 +101,7 @@ Public Class 名簿データ個別更新Tests
                     Sub()
                         表示(frm)
                         個人番号で照合(frm, "100000000003")
+                        Assert.Equal("1：登録", frm.cbo選挙人属性.Text)
                         離れる(frm, "txt全角項目_Validating", frm.txt現住所２, "3番地の2")
                         frm.cmd更新.PerformClick()
 

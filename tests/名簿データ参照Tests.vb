@@ -29,14 +29,14 @@ Public Class 名簿データ参照Tests
                 Assert.Equal("100000000001", .Item(3, 1).Text)
                 Assert.Equal("世帯主", .Item(4, 1).Text)
                 Assert.Equal("登録", .Item(6, 0).Text)
-                '3人目は転出、4人目は１１条、6人目は死亡（異動日と事由名）
-                Assert.Equal("表示", .Item(6, 4).Text)
+                '3人目は転出、4人目は１１条、6人目は死亡（異動日と事由名、属性は抹消）
                 Assert.Equal("令和6年8月1日", .Item(7, 4).Text)
                 Assert.Equal("県外転出", .Item(7, 5).Text)
                 Assert.Equal("別県別市", .Item(8, 4).Text)
                 Assert.Equal("１１条", .Item(7, 7).Text)
                 Assert.Equal("令和6年6月20日", .Item(7, 10).Text)
                 Assert.Equal("死亡", .Item(7, 11).Text)
+                Assert.Equal("抹消", .Item(6, 10).Text)
                 Assert.Equal("100000000010", .Item(3, 19).Text)
             End With
 

@@ -61,7 +61,7 @@ Public Class 帳票Tests
     ''' <summary>帳票を選んで、閲覧日の範囲から作る（frm帳票.帳票作成）。戻り値は件数、メッセージは strメッセージ。</summary>
     Private Function 帳票作成(ByVal bln公示用 As Boolean, ByVal str開始 As String, ByVal str終了 As String, ByVal str公示日 As String, ByRef strメッセージ As String) As Integer
         Using frm As New frm帳票
-            frm.rdo公示用閲覧状況一覧.Checked = bln公示用
+            frm.opt公示用閲覧状況一覧.Checked = bln公示用
             Dim args() As Object = {str開始, str終了, str公示日, ""}
             帳票作成 = CInt(呼出(frm, "帳票作成", args))
             strメッセージ = CStr(args(3))
@@ -125,7 +125,7 @@ Public Class 帳票Tests
                 Assert.Equal("閲覧する日付範囲を入力してください。", 呼出(frm, "入力チェック", args))
 
                 .txt日付開始.Text = "2019/04/30" : .txt日付終了.Text = "2019/04/01"
-                .rdo公示用閲覧状況一覧.Checked = True : .txt公示日.Text = ""
+                .opt公示用閲覧状況一覧.Checked = True : .txt公示日.Text = ""
                 Assert.Equal("正しい日付を入力してください。", 呼出(frm, "入力チェック", args))
 
                 .txt公示日.Text = "2019/05/15"
