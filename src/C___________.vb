@@ -71,8 +71,9 @@ Public Class Cクリップボードテキスト
         strClipboardText = Clipboard.GetText
         ' An empty clipboard leaves zero rows.
         If strClipboardText.Length > 0 Then
-            m行別データ = Split(strClipboardText, vbCrLf)
-            ' Text ending in CRLF leaves an empty last element, which is dropped.
+            ' Rows end in CRLF or LF (other programs on this system put LF).
+            m行別データ = Split(strClipboardText.Replace(vbCrLf, vbLf), vbLf)
+            ' Text ending in a line end leaves an empty last element, which is dropped.
             ' "a<TAB>b<CRLF>c<CRLF>" gives 2 rows, not 3.
             If m行別データ(m行別データ.Length - 1) = "" Then
                 ReDim Preserve m行別データ(m行別データ.Length - 2)

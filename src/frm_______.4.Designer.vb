@@ -77,6 +77,7 @@ Partial Class frm名簿登録日変更
         '
         'dtp変更後名簿登録日
         '
+        Me.dtp変更後名簿登録日.CalendarFont = New System.Drawing.Font("Arial", 9.0!)
         Me.dtp変更後名簿登録日.CalendarForeColor = System.Drawing.Color.FromArgb(CType(CType(11, Byte), Integer), CType(CType(35, Byte), Integer), CType(CType(69, Byte), Integer))
         Me.dtp変更後名簿登録日.CalendarMonthBackground = System.Drawing.Color.White
         Me.dtp変更後名簿登録日.CalendarTitleBackColor = System.Drawing.Color.FromArgb(CType(CType(17, Byte), Integer), CType(CType(138, Byte), Integer), CType(CType(203, Byte), Integer))

@@ -12,6 +12,7 @@ Public Class frmホストデータ取込
     '取込結果
     Private mint取込件数 As Integer
     Private mintエラー件数 As Integer
+    Private mblnログ出力 As Boolean
     Private mstrエラー内容 As String = ""
 
     Friend Sub New()
@@ -51,13 +52,17 @@ Public Class frmホストデータ取込
     Private Sub cmd取込実行_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd取込実行.Click
 
         Dim strファイル As String = ""
+        Dim obj取込設定 As New Cホストデータ管理.st取込設定
         Dim str名簿登録日 As String
         Dim strメッセージ As String
         Dim blnデータ有無 As Boolean = False
         Dim bln異動データ As Boolean = Me.opt異動データ.Checked
         Dim blnResult As Boolean
 
-        'ホストデータファイルの選択
+        'ホストデータファイルの選択（取込設定のホストデータファイルを初めに示す）
+        With New Cホストデータ管理
+            If .初期設定() AndAlso .取込設定検索(obj取込設定) Then strファイル = obj取込設定.ホストデータファイル
+        End With
         If Not New Cファイルダイアログ().ファイル選択(gobjIni情報.ホストデータ取込先フォルダ, strファイル) Then Exit Sub
 
         str名簿登録日 = C日付.和暦変換(Me.dtp名簿登録日.Value, "gy年M月d日")
@@ -95,9 +100,8 @@ Public Class frmホストデータ取込
         Else
             strメッセージ = str名簿登録日 & "の名簿データを登録しました。"
         End If
-        strメッセージ &= vbNewLine & "（取込件数：" & mint取込件数.ToString & "件　エラー件数：" & mintエラー件数.ToString & "件）"
+        strメッセージ &= 取込結果()
         If mintエラー件数 > 0 Then
-            strメッセージ &= vbNewLine & "エラーの内容は Log フォルダのログファイルを確認してください。"
             メッセージ表示_警告(strメッセージ, "")
         Else
             メッセージ表示_情報(strメッセージ, "")
@@ -135,6 +139,7 @@ Public Class frmホストデータ取込
         ホストデータ取込 = False
         mint取込件数 = 0
         mintエラー件数 = 0
+        mblnログ出力 = False
         mobj選挙人台帳管理 = New C選挙人台帳管理
         mobjホスト項目設定管理 = New Cホスト項目設定管理
 
@@ -241,6 +246,7 @@ Public Class frmホストデータ取込
                     If str項目別エラー(intI).Isエラー(obj合計エラー) Then
                         objログ.ログ出力(bln１行内ログ出力済, int行番号, intI, str項目別データ, 取込エラー内容(obj合計エラー), False, bln強制登録可)
                         bln１行内ログ出力済 = True
+                        mblnログ出力 = True
                     End If
                 Next
             Else
@@ -254,6 +260,7 @@ Public Class frmホストデータ取込
                     mint取込件数 += 1
                 ElseIf bln論理エラー Then
                     objログ.ログ出力("行" & int行番号.ToString & "　" & mobj選挙人台帳管理.エラー内容, True)
+                    mblnログ出力 = mblnログ出力 OrElse objログ.Is論理エラーログ出力
                     blnエラー = True
                 Else
                     mstrエラー内容 = メッセージ編集("行" & int行番号.ToString & "の登録でエラーが発生しました。", mobj選挙人台帳管理.エラー内容)
@@ -276,6 +283,7 @@ Public Class frmホストデータ取込
     Private Function 台帳ＤＢ登録() As Boolean
 
         Dim obj名簿登録状況 As New C選挙人台帳管理.st名簿登録状況
+        Dim blnデータ有無 As Boolean = False
 
         With obj名簿登録状況
             .名簿登録日 = Me.dtp名簿登録日.Value.ToString("yyyy/MM/dd")
@@ -284,6 +292,15 @@ Public Class frmホストデータ取込
         End With
 
         With mobj選挙人台帳管理
+            '登録する名簿データ（今回と前回の残り）が無ければ、空の台帳ＤＢは作らない
+            If Not .名簿閲覧ＤＢ台帳データ存在チェック(blnデータ有無) Then
+                mstrエラー内容 = メッセージ編集("取込データの確認でエラーが発生しました。", .エラー内容)
+                Return False
+            End If
+            If Not blnデータ有無 Then
+                mstrエラー内容 = "登録できる名簿データが無いため、名簿データは登録しませんでした。" & 取込結果()
+                Return False
+            End If
             台帳ＤＢ登録 = .台帳ＤＢ登録(Not mobjホスト項目設定管理.Is初回登録フラグ取り込み,
                                    Not mobjホスト項目設定管理.Is頁番号取り込み,
                                    obj名簿登録状況)
@@ -291,6 +308,18 @@ Public Class frmホストデータ取込
                 mstrエラー内容 = メッセージ編集("名簿データの登録でエラーが発生しました。", .エラー内容)
             End If
         End With
+
+    End Function
+
+    ''' <summary>
+    ''' 取込件数とエラー件数（ログに書いたときはログの案内も）
+    ''' </summary>
+    Private Function 取込結果() As String
+
+        取込結果 = vbNewLine & "（取込件数：" & mint取込件数.ToString & "件　エラー件数：" & mintエラー件数.ToString & "件）"
+        If mblnログ出力 Then
+            取込結果 &= vbNewLine & "エラーの内容は Log フォルダのログファイルを確認してください。"
+        End If
 
     End Function
 

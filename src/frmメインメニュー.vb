@@ -10,6 +10,14 @@ Public Class frmメインメニュー
 
     End Sub
 
+    Private Sub frmメインメニュー_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        '外部の取込も名簿を更新するので、ホストデータ取込と同じく更新権限のあるユーザーだけ実行できる
+        Me.cmd期日前投票システム取込.Enabled = gobjユーザー.IsＤＢ更新可
+        Me.cmd名簿管理システム取込.Enabled = gobjユーザー.IsＤＢ更新可
+
+    End Sub
+
     ''' <summary>
     ''' 画面をモーダルで表示し、閉じたら破棄します。
     ''' </summary>

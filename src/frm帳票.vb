@@ -177,7 +177,7 @@ Public Class frm帳票
 
     ''' <summary>
     ''' 閲覧日の範囲に閲覧のあった申出から、選ばれた帳票のファイルを作成します。
-    ''' 雛型はEXEのフォルダのTemplate\、作成先はiniの帳票ファイル保存フォルダです。
+    ''' 雛型はiniのExcelFolder、作成先はiniの帳票ファイル保存フォルダです。
     ''' </summary>
     ''' <returns>申出の件数（エラー時は-1）。0件のときはファイルを作成しません。</returns>
     Private Function 帳票作成(ByVal str閲覧日開始 As String, ByVal str閲覧日終了 As String, ByVal str公示日 As String, ByRef strメッセージ As String) As Integer
@@ -205,7 +205,7 @@ Public Class frm帳票
         End If
 
         With mobj帳票
-            .雛型ファイルパス = My.Application.Info.DirectoryPath & "\Template\"
+            .雛型ファイルパス = gobjIni情報.ExcelFolder
             .作成ファイルパス = gobjIni情報.帳票ファイル保存フォルダ
             If .作成ファイルパス <> "" Then My.Computer.FileSystem.CreateDirectory(.作成ファイルパス)
             If Not .ファイル作成() Then
