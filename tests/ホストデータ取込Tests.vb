@@ -11,6 +11,7 @@ Public Class ホストデータ取込Tests
 
     Public Sub New()
         テスト環境.準備()
+        ログイン("admin")
         'ログは取込ごとの新しいファイルだけを見る
         If Directory.Exists(mstrログフォルダ) Then Directory.Delete(mstrログフォルダ, True)
     End Sub
@@ -180,9 +181,10 @@ Public Class ホストデータ取込Tests
         gobjIni情報.Import_LogOutput = strLogOutput
         Try
             Using frm As frmホストデータ取込 = 取込画面()
-                Assert.True(CBool(呼出(frm, "ホストデータ取込", ファイル("異動.csv"), True)), CStr(値(frm, "mstrエラー内容")))
-                Assert.Equal(1, 値(frm, "mint取込件数"))
-                Assert.Equal(1, 値(frm, "mintエラー件数"))
+                frm.opt異動データ.Checked = True
+                Assert.Equal("異動データを反映しました。" & vbCrLf & "（取込件数：1件　エラー件数：1件）" &
+                             If(blnログ, vbCrLf & "エラーの内容は Log フォルダのログファイルを確認してください。", ""),
+                             取込実行(frm, ファイル("異動.csv")).Last)
             End Using
             Assert.Equal({"12 20270101 888888"}, 値一覧("SELECT d_outjiu + ' ' + d_outmday + ' ' + d_mjcd AS 値 FROM " & str台帳 & "E_SENDAI"))
             If blnログ Then
@@ -233,5 +235,40 @@ Public Class ホストデータ取込Tests
             gobjDB.DbRollbackTrans()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' 取込実行はファイルの選択に取込設定のホストデータファイルを示す。取り込めたデータが無ければ名簿データを登録しない。
+    ''' </summary>
+    <Fact>
+    Public Sub 取込実行は設定のファイルを示し取り込めたデータが無ければ名簿を登録しない()
+        Dim lst登録状況 As List(Of String) = 値一覧("SELECT j_renban AS 値 FROM E_SENJYO")
+        Using frm As frmホストデータ取込 = 取込画面()
+            Dim lstメッセージ As List(Of String) = 取込実行(frm, ファイル("同じ列のエラー.csv"))
+            Assert.Equal("登録できる名簿データが無いため、名簿データは登録しませんでした。" & vbCrLf & "（取込件数：0件　エラー件数：2件）" & vbCrLf &
+                         "エラーの内容は Log フォルダのログファイルを確認してください。", lstメッセージ.Last)
+        End Using
+        Assert.Equal(lst登録状況, 値一覧("SELECT j_renban AS 値 FROM E_SENJYO"))
+    End Sub
+
+    ''' <summary>
+    ''' 取込設定のホストデータファイルを strファイル にして取込実行を押し、確認に答えたメッセージを返します。ファイルの選択では
+    ''' ファイル名の欄（Mono のダイアログの２つ目のコンボ）にそのファイルが示されていることを確かめて開きます。
+    ''' </summary>
+    Private Shared Function 取込実行(ByVal frm As frmホストデータ取込, ByVal strファイル As String) As List(Of String)
+        Dim str示したファイル As String = ""
+        Dim str条件 As String = " WHERE c_hd = '50' AND c_id = 'Z1' AND c_key = '001'"
+        Dim str元 As String = 値一覧("SELECT c_sb1 AS 値 FROM SENCOM" & str条件)(0)
+        テスト環境.SQL("UPDATE SENCOM SET c_sb1 = '" & strファイル & "'" & str条件)
+        Try
+            取込実行 = メッセージ応答(Sub() frm.cmd取込実行.PerformClick(), DialogResult.OK,
+                Sub(dlg)
+                    str示したファイル = dlg.Controls.OfType(Of ComboBox).ElementAt(1).Text
+                    dlg.Controls.OfType(Of Button).First(Function(btn) btn.Text = "Open").PerformClick()
+                End Sub)
+            Assert.Equal(Path.GetFileName(strファイル), str示したファイル)
+        Finally
+            テスト環境.SQL("UPDATE SENCOM SET c_sb1 = '" & str元 & "'" & str条件)
+        End Try
+    End Function
 
 End Class

@@ -22,7 +22,7 @@ Public Class 名簿データ一括更新Tests
     Public Sub 貼り付けた個人番号を照合し登録済の行はロックして非合致の行に印を付ける()
         Using frm As New frm名簿データ一括更新
             表示(frm)
-            貼り付けて照合(frm, "100000000002" & vbCrLf & "９９９" & vbCrLf)
+            貼り付けて照合(frm, "100000000002" & vbLf & "９９９" & vbLf)
             With frm.elt名簿
                 Assert.Equal("1", .Item(0, 0).Text)
                 Assert.True(.Item(1, 0).Lock)
