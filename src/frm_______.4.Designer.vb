@@ -77,7 +77,6 @@ Partial Class frm名簿登録日変更
         '
         'dtp変更後名簿登録日
         '
-        Me.dtp変更後名簿登録日.CalendarFont = New System.Drawing.Font("Arial", 9.0!)
         Me.dtp変更後名簿登録日.CalendarForeColor = System.Drawing.Color.FromArgb(CType(CType(11, Byte), Integer), CType(CType(35, Byte), Integer), CType(CType(69, Byte), Integer))
         Me.dtp変更後名簿登録日.CalendarMonthBackground = System.Drawing.Color.White
         Me.dtp変更後名簿登録日.CalendarTitleBackColor = System.Drawing.Color.FromArgb(CType(CType(17, Byte), Integer), CType(CType(138, Byte), Integer), CType(CType(203, Byte), Integer))
@@ -85,6 +84,7 @@ Partial Class frm名簿登録日変更
         Me.dtp変更後名簿登録日.CalendarTrailingForeColor = System.Drawing.Color.Silver
         Me.dtp変更後名簿登録日.CustomFormat = "yyyy年MM月dd日"
         Me.dtp変更後名簿登録日.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.dtp変更後名簿登録日.CalendarFont = New System.Drawing.Font("Arial", 9.0!)
         Me.dtp変更後名簿登録日.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.dtp変更後名簿登録日.Location = New System.Drawing.Point(322, 192)
         Me.dtp変更後名簿登録日.Name = "dtp変更後名簿登録日"

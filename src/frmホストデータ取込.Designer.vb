@@ -52,9 +52,9 @@ Partial Class frmホストデータ取込
         '
         'dtp名簿登録日
         '
-        Me.dtp名簿登録日.CalendarFont = New System.Drawing.Font("Arial", 9.0!)
         Me.dtp名簿登録日.CustomFormat = "yyyy年MM月dd日"
         Me.dtp名簿登録日.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.dtp名簿登録日.CalendarFont = New System.Drawing.Font("Arial", 9.0!)
         Me.dtp名簿登録日.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.dtp名簿登録日.Location = New System.Drawing.Point(140, 70)
         Me.dtp名簿登録日.Name = "dtp名簿登録日"
