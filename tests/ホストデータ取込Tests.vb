@@ -2,8 +2,7 @@ Imports System.IO
 Imports System.Reflection
 
 ''' <summary>
-''' ホストデータ取込（frmホストデータ取込 の取込と台帳ＤＢ登録）と名簿データ削除（C選挙人台帳管理 →
-''' C名簿管理 → CＤＢ復元）。ホストデータファイルは tests/ホストデータ（Shift-JIS）にあります。
+''' ホストデータ取込（frmホストデータ取込 の取込と台帳ＤＢ登録）。ホストデータファイルは tests/ホストデータ（Shift-JIS）にあります。
 ''' </summary>
 Public Class ホストデータ取込Tests
 
@@ -16,13 +15,13 @@ Public Class ホストデータ取込Tests
     End Sub
 
     ''' <summary>取込画面を開き（Load で登録区分が入る）、取込と台帳ＤＢ登録を呼べるようにします。</summary>
-    Private Shared Function 取込画面() As frmホストデータ取込
+    Friend Shared Function 取込画面() As frmホストデータ取込
         Dim frm As New frmホストデータ取込
         表示(frm)
         Return frm
     End Function
 
-    Private Shared Function 値(ByVal frm As frmホストデータ取込, ByVal str名前 As String) As Object
+    Friend Shared Function 値(ByVal frm As frmホストデータ取込, ByVal str名前 As String) As Object
         Return GetType(frmホストデータ取込).GetField(str名前, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
     End Function
 
@@ -68,23 +67,6 @@ Public Class ホストデータ取込Tests
                 テスト環境.SQL("DELETE FROM E_SENJYO WHERE j_renban = " & int連番)
             End If
             テスト環境.SQL("DELETE FROM E_SENDAI")
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub 名簿データ削除は登録状況に削除の印を付け台帳ＤＢを消す()
-        Dim obj名簿管理 As New C名簿管理
-        Assert.True(obj名簿管理.台帳ＤＢ作成(990), obj名簿管理.エラー内容)
-        テスト環境.SQL("INSERT INTO E_SENJYO (j_renban, j_rday, j_tday, j_kbn, j_moto) VALUES (990, '20240101', '20240101', '1', '01')")
-        Try
-            Dim obj台帳管理 As New C選挙人台帳管理
-            Assert.True(obj台帳管理.登録済台帳ＤＢ削除("990"), obj台帳管理.エラー内容)
-            Assert.Equal({"1"}, 値一覧("SELECT j_del AS 値 FROM E_SENJYO WHERE j_renban = 990"))
-            Dim rs As ADODB.Recordset = Nothing
-            Assert.False(gobjDB.RsSelect("SELECT d_kojin FROM " & obj台帳管理.台帳ＤＢ名(990) & "E_SENDAI", rs))
-        Finally
-            obj名簿管理.台帳ＤＢ削除(990)
-            テスト環境.SQL("DELETE FROM E_SENJYO WHERE j_renban = 990")
         End Try
     End Sub
 

@@ -140,7 +140,7 @@ Public Class 名簿データ一括更新Tests
             表示(frm)
             貼り付けて照合(frm, "100000000012" & vbCrLf & "100000000001" & vbCrLf & "100000000005")
 
-            '見出しのクリック（カナ氏名の順、同じ列をもう一度で解除）
+            '見出しのクリックでその列（カナ氏名）の順に並べる
             Dim objClick As GrapeCity.Win.ElTabelle.ClickEventArgs = DirectCast(Activator.CreateInstance(GetType(GrapeCity.Win.ElTabelle.ClickEventArgs),
                 Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, New Object() {6}, Nothing), GrapeCity.Win.ElTabelle.ClickEventArgs)
             呼出(frm, "elt名簿_ColumnHeaders_HeadersClick", frm.elt名簿, objClick)

@@ -1,6 +1,6 @@
 ''' <summary>
-''' 名簿登録日変更（frm名簿登録日変更 と C選挙人台帳管理.名簿登録日変更）と名簿データ削除の一覧（frm名簿データ削除）。
-''' 台帳登録状況（E_SENJYO）に連番 801〜803（802 は削除済）を入れ、終わったら消します。
+''' 名簿登録日変更（frm名簿登録日変更 と C選挙人台帳管理.名簿登録日変更）と名簿データ削除（frm名簿データ削除 →
+''' C選挙人台帳管理 → C名簿管理 → CＤＢ復元）。台帳登録状況（E_SENJYO）に連番 801〜803（802 は削除済）を入れ、終わったら消します。
 ''' </summary>
 Public Class 名簿登録日変更Tests
     Inherits 一覧画面テスト
@@ -51,6 +51,32 @@ Public Class 名簿登録日変更Tests
             Assert.Equal(2, frm.elt名簿登録日.MaxRows)
             Assert.False(frm.cmd変更実行.Enabled)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub 名簿データ削除は確認のうえ登録状況に削除の印を付け台帳ＤＢを消す()
+        Dim obj名簿管理 As New C名簿管理
+        Assert.True(obj名簿管理.台帳ＤＢ作成(990), obj名簿管理.エラー内容)
+        データ追加("INSERT INTO E_SENJYO (j_renban, j_rday, j_tday, j_kbn, j_moto) VALUES (990, '20240101', '20240101', '1', '01')", _
+                   "DELETE FROM E_SENJYO WHERE j_renban = 990")
+        Try
+            ログイン("admin")
+            Using frm As New frm名簿データ削除
+                表示(frm)
+                frm.elt名簿登録日.ActivePosition = New GrapeCity.Win.ElTabelle.Position(1, 0)
+                Assert.Equal({"令和6年1月1日の名簿データを削除します。よろしいですか？"}, メッセージ応答(AddressOf frm.cmd削除.PerformClick, DialogResult.Cancel))
+                Assert.Equal({""}, 値一覧("SELECT IsNULL(j_del, '') AS 値 FROM E_SENJYO WHERE j_renban = 990"))
+
+                Assert.Equal({"令和6年1月1日の名簿データを削除します。よろしいですか？", "令和6年1月1日の名簿データを削除しました。"}, _
+                             メッセージ応答(AddressOf frm.cmd削除.PerformClick))
+                Assert.Equal({"803:令和3年4月1日", "801:令和2年4月1日"}, 一覧(frm.elt名簿登録日))
+            End Using
+            Assert.Equal({"1"}, 値一覧("SELECT j_del AS 値 FROM E_SENJYO WHERE j_renban = 990"))
+            Dim rs As ADODB.Recordset = Nothing
+            Assert.False(gobjDB.RsSelect("SELECT d_kojin FROM " & New C選挙人台帳管理().台帳ＤＢ名(990) & "E_SENDAI", rs))
+        Finally
+            obj名簿管理.台帳ＤＢ削除(990)
+        End Try
     End Sub
 
 End Class

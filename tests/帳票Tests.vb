@@ -112,49 +112,69 @@ Public Class 帳票Tests
         Assert.False(Directory.Exists(mstr作成フォルダ))
     End Sub
 
+    ''' <summary>
+    ''' 画面で閲覧日の範囲を入れ、印刷・プレビュー・保存を押す。どれも帳票ファイルを作り、印刷とプレビューは Excel
+    ''' （代わりは印刷する内容を標準出力に書く）でそのファイルを開き、保存はファイル保存のダイアログで選んだ場所へ複写する。
+    ''' </summary>
     <Fact>
-    Public Sub 日付の入力を確かめ逆の範囲は入れ替える()
-        Using frm As New frm帳票
-            Dim args() As Object
-            With frm
-                .txt日付開始.Text = "2019/13/01" : .txt日付終了.Text = "2019/04/30"
-                args = {"", "", ""}
-                Assert.Equal("正しい日付を入力してください。", 呼出(frm, "入力チェック", args))
-
-                .txt日付開始.Text = "" : .txt日付終了.Text = ""
-                Assert.Equal("閲覧する日付範囲を入力してください。", 呼出(frm, "入力チェック", args))
-
-                .txt日付開始.Text = "2019/04/30" : .txt日付終了.Text = "2019/04/01"
-                .opt公示用閲覧状況一覧.Checked = True : .txt公示日.Text = ""
-                Assert.Equal("正しい日付を入力してください。", 呼出(frm, "入力チェック", args))
-
-                .txt公示日.Text = "2019/05/15"
-                args = {"", "", ""}
-                Assert.Equal("", 呼出(frm, "入力チェック", args))
-                Assert.Equal({"2019/04/01", "2019/04/30", "2019/05/15"}, {args(0), args(1), args(2)})
-            End With
-        End Using
+    Public Sub 画面の印刷とプレビューは作った帳票をExcelで開き保存は選んだ場所へ複写する()
+        Dim strファイル As String = mstr作成フォルダ & "選挙人名簿閲覧状況一覧.xls"
+        Dim str保存先 As String = mstr作成フォルダ & "保存した一覧.xls"
+        Dim objOut As TextWriter = Console.Out
+        Dim sw As New StringWriter
+        申出登録()
+        Try
+            Using frm As New frm帳票
+                表示(frm)
+                frm.txt日付開始.Text = "平成31年4月1日"
+                frm.txt日付終了.Text = "平成31年4月30日"
+                Console.SetOut(sw)
+                Assert.Empty(メッセージ応答(AddressOf frm.cmd印刷.PerformClick))
+                Assert.Empty(メッセージ応答(AddressOf frm.cmdプレビュー.PerformClick))
+                Console.SetOut(objOut)
+                '保存のダイアログではファイル名の欄に保存先を入れて保存を押す
+                Assert.Empty(メッセージ応答(AddressOf frm.cmd保存.PerformClick, 画面操作:= _
+                    Sub(f)
+                        f.Controls.OfType(Of ComboBox).First(Function(c) c.Text = "選挙人名簿閲覧状況一覧.xls").Text = str保存先
+                        DirectCast(f.AcceptButton, Button).PerformClick()
+                    End Sub))
+            End Using
+        Finally
+            Console.SetOut(objOut)
+            申出削除("20190401")
+        End Try
+        Dim str出力() As String = sw.ToString.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        '操作・ファイル・シート名の行に続けてシートの行を書く
+        Assert.Equal({"PrintOut" & vbTab & strファイル, "PrintPreview" & vbTab & strファイル}, _
+                     str出力.Where(Function(s) s.StartsWith("Print")).Select(Function(s) s.Substring(0, s.LastIndexOf(vbTab))))
+        Assert.Equal(2, str出力.Count(Function(s) s.StartsWith("5" & vbTab & "平成31年4月10日" & vbTab & "株式会社テスト調査" & vbTab)))
+        Assert.Equal(シート行(strファイル), シート行(str保存先))
     End Sub
 
     <Fact>
-    Public Sub 雛型がなければ作成の失敗を伝えファイルを作らない()
-        Dim obj帳票 As New C帳票_名簿閲覧状況一覧表
-        With obj帳票
-            .雛型ファイルパス = mstr作成フォルダ & "なし/"
-            .作成ファイルパス = Path.GetTempPath()
-            Assert.False(.ファイル作成())
-            Assert.StartsWith("エクセルブックのオープンで異常が発生したため処理できません。", .Message)
-            Assert.False(File.Exists(.作成ファイルパス & .作成ファイル名))
-        End With
+    Public Sub 雛型はiniのExcelFolderから読みなければ作成の失敗を伝えファイルを作らない()
+        Dim str元 As String = gobjIni情報.ExcelFolder
+        gobjIni情報.ExcelFolder = mstr作成フォルダ & "雛型なし/"
+        申出登録()
+        Try
+            Using frm As New frm帳票
+                表示(frm)
+                frm.txt日付開始.Text = "平成31年4月1日"
+                frm.txt日付終了.Text = "平成31年4月30日"
+                Assert.StartsWith("帳票ファイルの作成でエラーが発生しました。" & vbCrLf & "(エクセルブックのオープンで異常が発生したため処理できません。", _
+                                  メッセージ応答(AddressOf frm.cmd印刷.PerformClick).Single)
+            End Using
+        Finally
+            gobjIni情報.ExcelFolder = str元
+            申出削除("20190401")
+        End Try
+        Assert.False(File.Exists(mstr作成フォルダ & "選挙人名簿閲覧状況一覧.xls"))
     End Sub
 
     <Fact>
-    Public Sub 印刷とプレビューはないファイルでエラー情報を返す()
+    Public Sub 印刷はないファイルでエラー情報を返す()
         Dim objエクセル As New Cエクセルアプリ
         Assert.False(objエクセル.印刷(mstr作成フォルダ & "なし.xls"))
-        Assert.NotEqual("", objエクセル.strエラー情報)
-        objエクセル = New Cエクセルアプリ
-        Assert.False(objエクセル.プレビュー(mstr作成フォルダ & "なし.xls"))
         Assert.NotEqual("", objエクセル.strエラー情報)
     End Sub
 

@@ -1,18 +1,15 @@
 ''' <summary>
-''' 閲覧申出の登録画面（frm申出登録）と表示範囲選択画面（frm表示範囲選択）。
+''' 閲覧申出の登録画面（frm申出登録）と表示範囲選択画面（frm表示範囲選択）。新規と削除は閲覧申出一覧（frm申出一覧）から開きます。
 ''' 申出はテストごとに別の申請日で作り、終わったら消します。
 ''' 台帳ＤＢがないときの投票区・町丁目は主データベースの SENCOM（seed.sql）のものです。
 ''' </summary>
 Public Class 申出登録Tests
-    Implements IDisposable
+    Inherits 一覧画面テスト
 
     Private mstr申請日 As String = ""
 
-    Public Sub New()
-        テスト環境.準備()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         If mstr申請日 <> "" Then 申出削除(CDate(mstr申請日).ToString("yyyyMMdd"))
     End Sub
 
@@ -55,6 +52,17 @@ Public Class 申出登録Tests
         Return frm
     End Function
 
+    ''' <summary>更新できる利用者で閲覧申出一覧を開き、申請日 mstr申請日 の申出を表示します（最初の申出を選んだまま）。</summary>
+    Private Function 申出一覧表示() As frm申出一覧
+        ログイン("admin")
+        Dim frm As New frm申出一覧
+        表示(frm)
+        frm.txt日付開始.Text = mstr申請日
+        frm.txt日付終了.Text = mstr申請日
+        メッセージ応答(AddressOf frm.cmd申出表示.PerformClick)
+        Return frm
+    End Function
+
     ''' <summary>表示範囲選択画面の範囲名のセル（先頭の列の intRow 行目）をクリックします。</summary>
     Private Sub 範囲クリック(ByVal frm As frm表示範囲選択, ByVal intRow As Integer)
         frm.elt表示範囲.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, intRow)
@@ -64,34 +72,43 @@ Public Class 申出登録Tests
     <Fact>
     Public Sub 新規登録した申出は閲覧者二人と選んだ投票区二つごと読み戻せる()
         mstr申請日 = "1999/01/04"
-        Dim frm As frm申出登録 = 登録画面(frm申出登録.処理モードenum.新規)
-        With frm
-            .txt申請日.Text = "平成11年1月4日"
-            .txt申出者氏名.Text = "山田　一郎"
-            .txt申出者電話番号.Text = "03-1234-5678"
-            .cbo閲覧目的.SelectedValue = "3"
-            .cbo閲覧方法.SelectedValue = "01"
-            .txt閲覧事項利用目的.Text = "世論調査"
-            .txt責任者氏名.Text = "責任　花子"
-            .elt閲覧者.MaxRows = 3
-            .elt閲覧者(0, 0).Value = "佐藤　花子"
-            .elt閲覧者(1, 0).Value = "港区二丁目"
-            .elt閲覧者(0, 1).Value = "鈴木　次郎"
-
-            '投票区は表示範囲選択画面で第１・第２投票区を選ぶ
-            メッセージ応答(AddressOf .cmd投票区選択.PerformClick, 画面操作:= _
+        Using frm一覧 As frm申出一覧 = 申出一覧表示()
+            Assert.Equal({"閲覧申出データを登録しました。"}, メッセージ応答(AddressOf frm一覧.cmd申出新規登録.PerformClick, 画面操作:= _
                 Sub(f)
-                    Dim frm範囲 As frm表示範囲選択 = DirectCast(f, frm表示範囲選択)
-                    Assert.Equal("投票区", frm範囲.lbl選択種別.Text)
-                    範囲クリック(frm範囲, 0)
-                    範囲クリック(frm範囲, 1)
-                    frm範囲.cmd選択終了.PerformClick()
-                End Sub)
-            Assert.Equal("第１投票区、第２投票区", .txt閲覧範囲_投票区.Text)
-
-            Assert.Equal({"閲覧申出データを登録しました。"}, メッセージ応答(AddressOf .cmd登録.PerformClick))
-            Assert.True(.処理実行)
-        End With
+                    If TypeOf f Is frm表示範囲選択 Then
+                        '投票区は表示範囲選択画面で第１・第２投票区を選ぶ
+                        Dim frm範囲 As frm表示範囲選択 = DirectCast(f, frm表示範囲選択)
+                        Assert.Equal("投票区", frm範囲.lbl選択種別.Text)
+                        範囲クリック(frm範囲, 0)
+                        範囲クリック(frm範囲, 1)
+                        frm範囲.cmd選択終了.PerformClick()
+                        Return
+                    End If
+                    Dim frm As frm申出登録 = DirectCast(f, frm申出登録)
+                    With frm
+                        .txt申請日.Text = "平成11年1月4日"
+                        .txt申出者氏名.Text = "山田　一郎"
+                        .txt申出者電話番号.Text = "03-1234-5678"
+                        .cbo閲覧目的.SelectedValue = "3"
+                        .cbo閲覧方法.SelectedValue = "01"
+                        .txt閲覧事項利用目的.Text = "世論調査"
+                        .txt責任者氏名.Text = "責任　花子"
+                        '閲覧者は最後の行に入力すると次の行が足される
+                        .elt閲覧者(0, 0).Value = "佐藤　花子"
+                        呼出(frm, "elt閲覧者_ValueChanged", .elt閲覧者, 値変更(0, 0))
+                        .elt閲覧者(1, 0).Value = "港区二丁目"
+                        呼出(frm, "elt閲覧者_ValueChanged", .elt閲覧者, 値変更(1, 0))
+                        .elt閲覧者(0, 1).Value = "鈴木　次郎"
+                        呼出(frm, "elt閲覧者_ValueChanged", .elt閲覧者, 値変更(0, 1))
+                        Assert.Equal(3, .elt閲覧者.MaxRows)
+                        .cmd投票区選択.PerformClick()
+                        Assert.Equal("第１投票区、第２投票区", .txt閲覧範囲_投票区.Text)
+                        .cmd登録.PerformClick()
+                    End With
+                End Sub))
+            '登録すると一覧を表示し直す
+            Assert.Equal({"佐藤　花子", "鈴木　次郎"}, {frm一覧.elt申出(7, 0).Text, frm一覧.elt申出(7, 1).Text})
+        End Using
 
         With 申出検索(mstr申請日)
             Assert.Equal(1, .閲覧申出件数)
@@ -213,16 +230,21 @@ Public Class 申出登録Tests
 
     <Fact>
     Public Sub 削除は確認のうえ申出と閲覧者と範囲と閲覧ログを消す()
-        Dim obj元 As C閲覧申出管理.st閲覧申出 = 申出作成("1999/01/12")
+        申出作成("1999/01/12")
         テスト環境.SQL("INSERT INTO E_SENLOG (l_sday, l_renban, l_erenban, l_eday) VALUES ('19990112', 1, 1, '19990113')")
-        Dim frm As frm申出登録 = 登録画面(frm申出登録.処理モードenum.削除, obj元)
+        Using frm一覧 As frm申出一覧 = 申出一覧表示()
+            '確認で取り消すと何も消さない（画面は戻るで閉じる）
+            Assert.Equal({"この閲覧申出を削除します。よろしいですか？"}, メッセージ応答(AddressOf frm一覧.cmd申出削除.PerformClick, DialogResult.Cancel, _
+                Sub(f)
+                    DirectCast(f, frm申出登録).cmd登録.PerformClick()
+                    DirectCast(f, frm申出登録).cmd戻る.PerformClick()
+                End Sub))
+            Assert.Equal(1, 申出検索("1999/01/12").閲覧申出件数)
 
-        Assert.Equal({"この閲覧申出を削除します。よろしいですか？"}, メッセージ応答(AddressOf frm.cmd登録.PerformClick, DialogResult.Cancel))
-        Assert.False(frm.処理実行)
-        Assert.Equal(1, 申出検索("1999/01/12").閲覧申出件数)
-
-        Assert.Equal({"この閲覧申出を削除します。よろしいですか？", "閲覧申出データを削除しました。"}, メッセージ応答(AddressOf frm.cmd登録.PerformClick))
-        Assert.True(frm.処理実行)
+            '削除すると一覧を表示し直す
+            Assert.Equal({"この閲覧申出を削除します。よろしいですか？", "閲覧申出データを削除しました。", "入力された日付範囲の閲覧申出情報は登録されていません。"}, _
+                         メッセージ応答(AddressOf frm一覧.cmd申出削除.PerformClick, 画面操作:= Sub(f) DirectCast(f, frm申出登録).cmd登録.PerformClick()))
+        End Using
         Assert.Equal(0, 件数("E_SENSIN", "s_sday = '19990112'") + 件数("E_SENSYA", "s_sday = '19990112'") _
                       + 件数("E_SENHAN", "h_sday = '19990112'") + 件数("E_SENLOG", "l_sday = '19990112'"))
     End Sub

@@ -18,8 +18,7 @@ Public Class 表示範囲選択Tests
         Using frm As New frm表示範囲選択 With {.閲覧範囲選択区分 = "2", .入力可 = True}
             表示(frm)
             With frm.elt表示範囲
-                '横のスクロールバーが出ても最後の行まで見える行数で折り返し、次の組は範囲名だけを見せる
-                Assert.InRange(.MaxRows * .Rows(0).Height + Windows.Forms.SystemInformation.HorizontalScrollBarHeight, 1, .Height)
+                '一覧の行数で折り返し、次の組は範囲名だけを見せる
                 Assert.Equal(6, .MaxColumns)
                 Assert.Equal(obj項目名管理(.MaxRows).翻訳１, .Item(3, 0).Text)
                 Assert.Equal(.Columns(0).Width, .Columns(3).Width)

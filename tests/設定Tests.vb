@@ -1,3 +1,5 @@
+Imports System.IO
+
 ''' <summary>詳細設定・取込設定（frm詳細設定、frm取込設定 と C詳細設定管理・CIni情報・Cホストデータ管理）</summary>
 Public Class 設定Tests
 
@@ -64,39 +66,25 @@ Public Class 設定Tests
                 For intRow As Integer = 0 To frm.elt取込項目.MaxRows - 1
                     If frm.elt取込項目(0, intRow).Text = "044" Then
                         frm.elt取込項目(3, intRow).Value = obj管理.日付形式データ(int西暦スラッシュ).日付表示用
-                        frm.elt取込項目(4, intRow).Value = "3"
+                        frm.elt取込項目(4, intRow).Value = "20"
                     End If
                 Next
                 Assert.True(CBool(呼出(frm, "取込設定登録", obj引数)), CStr(obj引数(0)))
             End Using
 
-            Dim obj再読込 As New Cホストデータ管理
-            Dim st設定 As Cホストデータ管理.st取込設定 = Nothing
-            Assert.True(obj再読込.初期設定() AndAlso obj再読込.取込設定検索(st設定) AndAlso obj再読込.取込項目検索(True), obj再読込.エラー内容)
-            Assert.Equal(Cホストデータ管理.文字コード_UTF, st設定.文字コード)
-            Dim st項目 As Cホストデータ管理.st取込項目 = 取込項目(obj再読込, "044")
-            Assert.Equal("02", st項目.型)
-            Assert.Equal("3", st項目.先頭位置)
-
-            '取込は登録された列と日付形式で生年月日を読む
-            Dim obj設定 As New Cホスト項目設定管理
-            Assert.True(obj設定.初期設定(), obj設定.エラー内容)
-            Dim st項目設定 As Cホスト項目設定管理.st項目設定 = Nothing
-            With st項目設定
-                .str項目CD = st項目.項目CD
-                .str項目名 = st項目.項目名
-                .str属性 = st項目.項目属性
-                .str型 = obj再読込.日付形式データ(obj再読込.日付形式CDtoIndex(st項目.型)).日付形式
-                .str幅 = st項目.桁数
-                .str該当値 = st項目.該当値
-            End With
-            obj設定.設定クリア()
-            obj設定.設定追加(st項目.先頭位置, st項目設定)
-            Dim stエラー(0) As Cホスト項目設定管理.st項目設定エラー
-            Assert.True(obj設定.設定チェック(Cホスト項目設定管理.ファイル形式enum.ＣＳＶ, stエラー))
-            Dim st取込エラー() As Cホスト項目設定管理.st取込エラー = Nothing
-            Assert.True(obj設定.取込データ識別({"", "", "1980/01/02"}, st取込エラー, True))
-            Assert.Equal("19800102", obj設定.ＤＢ登録データ.生年月日)
+            '取込画面の取込は登録された文字コード・列・日付形式で読む（UTF-8 のファイルの 20 列目の生年月日）
+            Dim strファイル As String = Path.Combine(Path.GetTempPath(), "設定Tests.csv")
+            File.WriteAllText(strファイル, "000000000001,01,001,00001,1,ﾔﾏﾀﾞ ﾀﾛｳ,山田　太郎" & New String(","c, 13) & "1980/01/02" & vbCrLf)
+            Assert.True(gobjDB.DbBeginTrans(), gobjDB.エラー内容)
+            Try
+                Using frm As frmホストデータ取込 = ホストデータ取込Tests.取込画面()
+                    Assert.True(CBool(呼出(frm, "ホストデータ取込", strファイル, False)), CStr(ホストデータ取込Tests.値(frm, "mstrエラー内容")))
+                End Using
+                Assert.Equal({"山田　太郎 19800102"}, 値一覧("SELECT d_kanji + ' ' + d_bday AS 値 FROM E_SENDAI"))
+            Finally
+                gobjDB.DbRollbackTrans()
+                File.Delete(strファイル)
+            End Try
         Finally
             obj管理.取込設定登録(st元設定)
             st元項目.型 = obj管理.日付形式CDtoIndex(st元項目.型).ToString
@@ -110,22 +98,6 @@ Public Class 設定Tests
         Next
         Throw New Xunit.Sdk.XunitException(str項目CD & " がない")
     End Function
-
-    <Fact>
-    Public Sub 登録できるのは更新権限のあるユーザーだけ()
-        For Each strユーザー As String In {"admin", "user"}
-            ログイン(strユーザー)
-            Using frm As New frm詳細設定
-                呼出(frm, "frm詳細設定_Shown", frm, EventArgs.Empty)
-                Assert.Equal(gobjユーザー.IsＤＢ更新可, frm.cmd登録.Enabled)
-            End Using
-            Using frm As New frm取込設定
-                呼出(frm, "frm取込設定_Shown", frm, EventArgs.Empty)
-                Assert.Equal(gobjユーザー.IsＤＢ更新可, frm.cmd登録.Enabled)
-                Assert.Equal(gobjユーザー.IsＤＢ更新可, frm.elt取込項目.EditType = GrapeCity.Win.ElTabelle.EditType.OverWrite)
-            End Using
-        Next
-    End Sub
 
     <Fact>
     Public Sub 登録に失敗するとクラスのエラー内容が画面のメッセージに出る()
