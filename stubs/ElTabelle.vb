@@ -1146,7 +1146,7 @@ Namespace GrapeCity.Win.ElTabelle
             End If
         End Sub
 
-        ''' <summary>数字の列には半角数字だけを入力させます。</summary>
+        ''' <summary>数字の列には半角数字と小数点（一つまで）だけを入力させます。</summary>
         Private Sub mdgv_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles mdgv.EditingControlShowing
             Dim txt As TextBox = TryCast(e.Control, TextBox)
             If txt IsNot Nothing Then
@@ -1159,9 +1159,22 @@ Namespace GrapeCity.Win.ElTabelle
             If mdgv.CurrentCell Is Nothing OrElse mlst列(mdgv.CurrentCell.ColumnIndex).種類 <> 列種類.数字 Then
                 Return
             End If
+            Dim txt As TextBox = DirectCast(sender, TextBox)
+            If e.KeyChar = "."c AndAlso Not txt.Text.Remove(txt.SelectionStart, txt.SelectionLength).Contains(".") Then
+                Return
+            End If
             If Not Char.IsControl(e.KeyChar) AndAlso (e.KeyChar < "0"c OrElse e.KeyChar > "9"c) Then
                 e.Handled = True
             End If
+        End Sub
+
+        ''' <summary>
+        ''' クリックした一覧にフォーカスを移し、キー入力がセルに届くようにします。Mono ではモーダル画面やメッセージボックスが
+        ''' 閉じたあと画面のどこにもフォーカスがなく、クリックによる選択は（画面がフォーカスを持たないので）アクティブコントロールを
+        ''' 変えるだけでフォーカスを移しません。Focus はフォーカスを直接移します（フォーカスがあれば何もしません）。
+        ''' </summary>
+        Private Sub mdgv_MouseDown(sender As Object, e As MouseEventArgs) Handles mdgv.MouseDown
+            mdgv.Focus()
         End Sub
 
         Private Sub mdgv_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles mdgv.CellClick

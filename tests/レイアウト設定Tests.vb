@@ -10,6 +10,7 @@ Public Class レイアウト設定Tests
         表示列 = 3
         表示行 = 4
         枠の幅 = 5
+        フォントサイズ = 7
         フォント名 = 9
     End Enum
 
@@ -77,6 +78,23 @@ Public Class レイアウト設定Tests
             Assert.Equal({"未入力の欄があるため登録できません。"}, メッセージ応答(AddressOf frm.cmd登録.PerformClick))
         End Using
         Assert.Equal("2", 登録済のレイアウト().First(Function(o) o.項目CD = "022").表示列)
+    End Sub
+
+    <Fact>
+    Public Sub フォントサイズには数字と小数点一つだけを入力できる()
+        Using frm As New frmレイアウト設定
+            表示(frm)
+            Dim dgv As DataGridView = DirectCast(frm.elt設定.Controls(0), DataGridView)
+            frm.elt設定.ActivePosition = New GrapeCity.Win.ElTabelle.Position(col.フォントサイズ, 行(frm, "021"))
+            Assert.True(dgv.BeginEdit(True))
+            Dim txt As Control = dgv.EditingControl
+            txt.Text = ""
+            Dim objWndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            For Each chr As Char In "1a0.5.x"
+                objWndProc.Invoke(txt, {Message.Create(txt.Handle, &H102, New IntPtr(AscW(chr)), IntPtr.Zero)})    'WM_CHAR
+            Next
+            Assert.Equal("10.5", txt.Text)
+        End Using
     End Sub
 
 End Class

@@ -110,6 +110,23 @@ Public Class 申出登録Tests
         End With
     End Sub
 
+    ''' <summary>
+    ''' 表示範囲選択画面を閉じたあとでも、閲覧者のセルのクリック（マウスのボタンを押して離すメッセージ）で一覧にフォーカスが移り、
+    ''' キー入力が一覧に届く。
+    ''' </summary>
+    <Fact>
+    Public Sub 表示範囲選択を閉じたあと閲覧者のセルをクリックすると一覧に入力できる()
+        Dim frm As frm申出登録 = 登録画面(frm申出登録.処理モードenum.新規)
+        メッセージ応答(AddressOf frm.cmd投票区選択.PerformClick, 画面操作:=Sub(f) DirectCast(f, frm表示範囲選択).cmd戻る.PerformClick())
+        Dim dgv As Control = frm.elt閲覧者.Controls(0)
+        Dim objWndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        For Each intMsg As Integer In {&H201, &H202}    'WM_LBUTTONDOWN, WM_LBUTTONUP（先頭の行の住所のセル）
+            objWndProc.Invoke(dgv, {Message.Create(dgv.Handle, intMsg, New IntPtr(If(intMsg = &H201, 1, 0)), New IntPtr(&H1E0190))})
+        Next
+        Assert.True(frm.elt閲覧者.ContainsFocus)
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub 申請日が正しい日付でなければ何も登録しない()
         mstr申請日 = "1999/01/05"
