@@ -218,6 +218,7 @@ Namespace GrapeCity.Win.ElTabelle
         Friend 幅 As Integer = 80
         Friend 非表示 As Boolean
         Friend 種類 As 列種類 = 列種類.文字
+        Friend 小数点 As Boolean
         Friend エディタ As ComboBoxEditor
 
         Friend Function 複製() As 列情報
@@ -1146,7 +1147,7 @@ Namespace GrapeCity.Win.ElTabelle
             End If
         End Sub
 
-        ''' <summary>数字の列には半角数字と小数点（一つまで）だけを入力させます。</summary>
+        ''' <summary>数字の列には半角数字だけを、小数の列には半角数字と小数点（一つまで）だけを入力させます。</summary>
         Private Sub mdgv_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles mdgv.EditingControlShowing
             Dim txt As TextBox = TryCast(e.Control, TextBox)
             If txt IsNot Nothing Then
@@ -1160,7 +1161,7 @@ Namespace GrapeCity.Win.ElTabelle
                 Return
             End If
             Dim txt As TextBox = DirectCast(sender, TextBox)
-            If e.KeyChar = "."c AndAlso Not txt.Text.Remove(txt.SelectionStart, txt.SelectionLength).Contains(".") Then
+            If e.KeyChar = "."c AndAlso mlst列(mdgv.CurrentCell.ColumnIndex).小数点 AndAlso Not txt.Text.Remove(txt.SelectionStart, txt.SelectionLength).Contains(".") Then
                 Return
             End If
             If Not Char.IsControl(e.KeyChar) AndAlso (e.KeyChar < "0"c OrElse e.KeyChar > "9"c) Then
@@ -1331,7 +1332,8 @@ Namespace GrapeCity.Win.ElTabelle
     ''' RowHeaderWidth=80         行見出しの幅（0 または省略で行見出しなし）
     ''' ColumnHeaders=Hidden      列見出しを出さない（省略で出す）
     ''' EditType=ReadOnly         編集方法（None / OverWrite / ReadOnly）
-    ''' Column=見出し,幅[,Hidden][,CheckBox|ComboBox|Number]   列（並び順のとおり。見出しの \n は改行）
+    ''' Column=見出し,幅[,Hidden][,CheckBox|ComboBox|Number|Decimal]   列（並び順のとおり。見出しの \n は改行。
+    '''                           Number は半角数字だけ、Decimal は小数点一つまでも入れられる数字）
     ''' </code>
     ''' </summary>
     <TypeConverter(GetType(SheetDataConverter))>
@@ -1387,6 +1389,9 @@ Namespace GrapeCity.Win.ElTabelle
                         objInfo.種類 = 列種類.チェック
                     Case "Number"
                         objInfo.種類 = 列種類.数字
+                    Case "Decimal"
+                        objInfo.種類 = 列種類.数字
+                        objInfo.小数点 = True
                     Case "ComboBox"
                         '画面が CellEditor で項目を入れるまでは空の一覧
                         objInfo.エディタ = New ComboBoxEditor With {.Editable = False}

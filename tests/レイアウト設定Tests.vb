@@ -85,15 +85,23 @@ Public Class レイアウト設定Tests
         Using frm As New frmレイアウト設定
             表示(frm)
             Dim dgv As DataGridView = DirectCast(frm.elt設定.Controls(0), DataGridView)
-            frm.elt設定.ActivePosition = New GrapeCity.Win.ElTabelle.Position(col.フォントサイズ, 行(frm, "021"))
-            Assert.True(dgv.BeginEdit(True))
-            Dim txt As Control = dgv.EditingControl
-            txt.Text = ""
             Dim objWndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            For Each chr As Char In "1a0.5.x"
-                objWndProc.Invoke(txt, {Message.Create(txt.Handle, &H102, New IntPtr(AscW(chr)), IntPtr.Zero)})    'WM_CHAR
-            Next
-            Assert.Equal("10.5", txt.Text)
+            Dim キー入力 = Function(ByVal intCol As Integer) As String
+                frm.elt設定.ActivePosition = New GrapeCity.Win.ElTabelle.Position(intCol, 行(frm, "021"))
+                Assert.True(dgv.BeginEdit(True))
+                Dim txt As Control = dgv.EditingControl
+                txt.Text = ""
+                For Each chr As Char In "1a0.5.x"
+                    objWndProc.Invoke(txt, {Message.Create(txt.Handle, &H102, New IntPtr(AscW(chr)), IntPtr.Zero)})    'WM_CHAR
+                Next
+                Dim strText As String = txt.Text
+                dgv.CancelEdit()
+                dgv.EndEdit()
+                Return strText
+            End Function
+            Assert.Equal("10.5", キー入力(col.フォントサイズ))
+            '整数の列（表示行）は小数点を受け付けない
+            Assert.Equal("105", キー入力(col.表示行))
         End Using
     End Sub
 
