@@ -68,6 +68,7 @@ Public Class CＤＢ復元
             database = mServer.Databases(str削除ＤＢ名)
             If database IsNot Nothing Then
                 database.DatabaseOptions.UserAccess = Microsoft.SqlServer.Management.Smo.DatabaseUserAccess.Restricted
+                database.Alter()
                 database.Drop()
             End If
         Catch ex As Exception
@@ -77,7 +78,7 @@ Public Class CＤＢ復元
         Return blnRtn
     End Function
     Friend Sub testDrop()
-        If サーバー接続("dbserver.example\sqlexpress", "dbuser", "<PASSWORD>") Then
+        If サーバー接続(gobjIni情報.DB_Server, gobjIni情報.DB_User, gobjIni情報.DB_Password) Then
             ＤＢ削除("名簿閲覧_台帳8")
         End If
     End Sub
@@ -86,7 +87,7 @@ Public Class CＤＢ復元
         Dim strバックアップＤＢ名 As String = "名簿閲覧_台帳"
         Dim strリストアファイルパス As String = "C:\Program Files\Microsoft SQL Server\MSSQL.1\MSSQL\DATA\"
         Dim strリストアＤＢ名 As String = "名簿閲覧_台帳8"
-        If サーバー接続("dbserver.example\sqlexpress", "dbuser", "<PASSWORD>") Then
+        If サーバー接続(gobjIni情報.DB_Server, gobjIni情報.DB_User, gobjIni情報.DB_Password) Then
             リストア(strバックパスファイル, strバックアップＤＢ名, strリストアファイルパス, strリストアＤＢ名)
         End If
     End Sub
@@ -106,7 +107,7 @@ Public Class CＤＢ復元
                                                                               strリストアファイルパス & strリストアＤＢ名 & ".mdf")                      'ＤＢファイル
         復元データファイル(1) = New Microsoft.SqlServer.Management.Smo.RelocateFile("名簿閲覧_台帳_log", _
                                                                                strリストアファイルパス & strリストアＤＢ名 & "_1.ldf")            'ログファイル
-        If ConnectServer(mServerConnection, "dbserver.example\sqlexpress", "dbuser", "<PASSWORD>") = True Then
+        If ConnectServer(mServerConnection, gobjIni情報.DB_Server, gobjIni情報.DB_User, gobjIni情報.DB_Password) = True Then
             mServer = New Microsoft.SqlServer.Management.Smo.Server(mServerConnection)
             RestoreDB(mServer, mRestore, 復元データファイル, strリストアＤＢ名, strバックパスファイル, strバックアップファイル名)
         End If
@@ -209,14 +210,14 @@ Public Class CＤＢ復元
     End Function
     '***************************************************************************
     '***************************************************************************
-    Friend Sub Backup()
+    Friend Function Backup() As Boolean
         Dim cn As Microsoft.SqlServer.Management.Common.ServerConnection
         cn = New Microsoft.SqlServer.Management.Common.ServerConnection()
         With cn
-            .ServerInstance = "dbserver.example\sqlexpress" 'ＳＱＬサーバーインスタンス
+            .ServerInstance = gobjIni情報.DB_Server     'ＳＱＬサーバーインスタンス
             .LoginSecure = False                        '標準認証
-            .Login = "dbuser"                      'ユーザーID
-            .Password = "<PASSWORD>"                'パスワード
+            .Login = gobjIni情報.DB_User                'ユーザーID
+            .Password = gobjIni情報.DB_Password         'パスワード
             .SqlExecutionModes = Microsoft.SqlServer.Management.Common.SqlExecutionModes.ExecuteSql Or _
                                 Microsoft.SqlServer.Management.Common.SqlExecutionModes.CaptureSql
             ' This timeout is 300 seconds, compared with 5 in ConnectServer.
@@ -226,6 +227,8 @@ Public Class CＤＢ復元
         Try
             cn.Connect()
         Catch ex As Exception
+            mstrエラー内容 = "ＳＱＬサーバーに接続できませんでした。(" & ex.Message & ")"
+            Return False
         End Try
 
         Dim server As Microsoft.SqlServer.Management.Smo.Server
@@ -243,8 +246,13 @@ Public Class CＤＢ復元
         Try
             bk.SqlBackup(server)
         Catch ex As Exception
+            mstrエラー内容 = "ＤＢのバックアップが出来ませんでした。(" & ex.Message & ")"
+            Return False
+        Finally
+            cn.Disconnect()
         End Try
-    End Sub
+        Return True
+    End Function
     '***************************************************************************
     '＜機能＞
     '       リストア実行（進行度状況書き込み）

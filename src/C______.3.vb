@@ -271,7 +271,7 @@ Public Class C閲覧ログ管理
                 str条件 += " AND "
             End If
             str条件 += " x.l_sday = " + SqlString(CDate(str申請日).ToString("yyyyMMdd"))
-            str条件 += " AND x.l_renban = " + SqlNumeric(str申請連番)
+            If str申請連番.Length <> 0 Then str条件 += " AND x.l_renban = " + SqlNumeric(str申請連番)
         End If
 
         str実行sql文 += str条件

@@ -329,9 +329,9 @@ Public Class C閲覧申出管理
             ' date is unchanged, the old number is reused.
             If IsNothing(obj閲覧申出更新前.申請日) OrElse obj閲覧申出.申請日DB登録形式 <> obj閲覧申出更新前.申請日DB登録形式 Then
 
-                ' blnOK is set here on every path that reaches 310. For a new request nothing else
-                ' has set it, and for a moved request this overwrites the delete result.
-                blnOK = 最大連番取得(obj閲覧申出.申請日DB登録形式, lng連番)
+                ' For a new request nothing else has set blnOK. For a moved request a failed delete
+                ' keeps it False, so nothing is inserted and the delete is rolled back.
+                If IsNothing(obj閲覧申出更新前.申請日) OrElse blnOK Then blnOK = 最大連番取得(obj閲覧申出.申請日DB登録形式, lng連番)
 
                 If blnOK Then
                     obj閲覧申出.申請連番 = (lng連番 + 1).ToString()

@@ -351,8 +351,9 @@ Public Class C選挙人台帳管理
                         ByRef bln論理エラー As Boolean) As Boolean
         ' Change records (bln異動データ True) update the latest non-deleted numbered database. All
         ' other records are inserted into the staging E_SENDAI. The Static locals keep the
-        ' database name for the life of this instance, so it is resolved on the first change
-        ' record only, and a database registered later is not picked up by the same instance. A
+        ' database name for the life of this instance, so it is resolved once, on the first change
+        ' record whose lookup succeeds, and a database registered later is not picked up by the
+        ' same instance. A
         ' missing 個人番号 is reported through bln論理エラー so callers can tell it apart from a database
         ' error.
         Static bln初回 As Boolean = True
@@ -362,15 +363,15 @@ Public Class C選挙人台帳管理
         Dim blnデータ有 As Boolean = False
         If bln異動データ = True Then
             If bln初回 = True Then
-                bln初回 = False
                 '最新台帳ＤＢ番号取得
                 blnリターン = 最新台帳ＤＢ番号取得(int台帳ＤＢ番号)
                 If blnリターン = True Then
+                    bln初回 = False
                     strDBNAME = Me.台帳ＤＢ名(int台帳ＤＢ番号)
                 End If
             End If
             '台帳データ存在チェック
-            blnリターン = 台帳データ存在チェック(ヘッダーＩＤ_共通, obj選挙人台帳, strDBNAME, blnデータ有)
+            If blnリターン = True Then blnリターン = 台帳データ存在チェック(ヘッダーＩＤ_共通, obj選挙人台帳, strDBNAME, blnデータ有)
             If blnリターン = True Then
                 'データあり
                 If blnデータ有 = True Then
@@ -1044,10 +1045,11 @@ Public Class C選挙人台帳管理
                 If blnリターン = True Then
                     mstr処理時間 &= Now.ToString & " 台帳登録状況登録開始 " & vbCrLf
                     blnリターン = 台帳登録状況登録(int台帳ＤＢ番号, obj名簿登録状況)
-                Else
+                End If
+                If blnリターン = False Then
                     mstr処理時間 &= Now.ToString & " 台帳ＤＢ削除開始 " & vbCrLf
-                    ' If the lookup-table or register copy fails, the new database is dropped, and
-                    ' the earlier failure is what the method returns.
+                    ' If the lookup-table copy, the register copy or the status row fails, the new
+                    ' database is dropped, and the earlier failure is what the method returns.
                     bln削除結果 = obj名簿管理.台帳ＤＢ削除(int台帳ＤＢ番号)
                 End If
             End If
@@ -2087,8 +2089,10 @@ Public Class C選挙人台帳管理
                 If Not .EOF Then
                     mobj最新名簿登録日 = 抽出日付西暦変換(.Fields("名簿登録日").Value)
                 End If
+                .Close()
             End With
         End If
+        mobjRecordSet = Nothing
 
         Return blnリターン
     End Function
@@ -2125,8 +2129,10 @@ Public Class C選挙人台帳管理
                     End With
                     .MoveNext()
                 Loop
+                .Close()
             End With
         End If
+        mobjRecordSet = Nothing
 
         Return blnリターン
     End Function

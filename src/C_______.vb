@@ -6,11 +6,11 @@ Public Class Cエクセルアプリ
     Friend strエラー情報 As String = ""
 
     Friend Function 印刷(ByVal strファイルフルパス As String, Optional ByVal bln画面表示制御 As Boolean = False) As Boolean
-        印刷 = PrintData(strファイルフルパス, False, bln画面表示制御)
+        印刷 = PrintData(strファイルフルパス, False, bln画面表示制御:=bln画面表示制御)
     End Function
 
     Friend Function プレビュー(ByVal strファイルフルパス As String, Optional ByVal bln画面表示制御 As Boolean = False) As Boolean
-        プレビュー = PrintData(strファイルフルパス, True, bln画面表示制御)
+        プレビュー = PrintData(strファイルフルパス, True, bln画面表示制御:=bln画面表示制御)
     End Function
 
     ''' <summary>
@@ -68,22 +68,21 @@ Public Class Cエクセルアプリ
                 End If
             End If
 
-            ' Close(True) saves any changes back to the file.
-            xlBook.Close(True)
-
-            ' Children are released before their parents, and the application last in Finally. A
-            ' reference left held can keep the Excel process running.
-            MRComObject(xlSheet)
-            MRComObject(xlSheets)
-            MRComObject(xlBook)
-            MRComObject(xlBooks)
-
             blnRet = True
 
         Catch ex As Exception
             strエラー情報 = ex.Message
 
         Finally
+            ' The book is only printed, so it is closed without saving, also after an error.
+            If xlBook IsNot Nothing Then xlBook.Close(False)
+
+            ' Children are released before their parents, and the application last. A reference
+            ' left held can keep the Excel process running.
+            MRComObject(xlSheet)
+            MRComObject(xlSheets)
+            MRComObject(xlBook)
+            MRComObject(xlBooks)
             xlApp.Quit()
             MRComObject(xlApp)
 

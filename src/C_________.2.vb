@@ -355,6 +355,7 @@ Friend Class Cホスト項目設定管理
             項目別設定情報作成(enmファイル形式)
             ' Reasons 13 and 12 are later chosen from the destination municipality code whenever
             ' either code 313 or 312 has no column of its own.
+            mbln異動事由県内県外判定 = False
             If Not Is取り込み項目設定("313") OrElse
                Not Is取り込み項目設定("312") Then
                 mbln異動事由県内県外判定 = True
@@ -577,7 +578,6 @@ Friend Class Cホスト項目設定管理
                                         str項目別エラー(intI) = .strエラー
                                     ElseIf str該当値.Length = 0 Then
                                         If .項目詳細(intJ).bln必須 Then
-                                            .int詳細Index = -1
                                             .strエラー.bln必須項目未設定 = True
                                             項目別データ識別 = False
                                             str項目別エラー(intI) = .strエラー

@@ -18,7 +18,7 @@ Public Class Cテキスト固定長改行なし
 
         Open = True
         Try
-            mobjStream = New FileStream(strFileName, FileMode.Open)
+            mobjStream = New FileStream(strFileName, FileMode.Open, FileAccess.Read)
             mobjReader = New BinaryReader(mobjStream, GetEncoding(enmEncoding))
         Catch ex As Exception
             Open = False

@@ -208,7 +208,7 @@ Public Class Cレイアウト管理
         strSql = strSql & " FROM"
         strSql = strSql & " vSENCOM_センタリング AS a"
         strSql = strSql & " ORDER BY センタリングCD"
-        ReDim Me.mobjレイアウト(-1)
+        ReDim Me.mobjセンタリングデータ(-1)
         blnRet = データ抽出(strSql, Me.mobjRecordSet, 30)
         If blnRet = True Then
             With Me.mobjRecordSet

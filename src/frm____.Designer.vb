@@ -40,7 +40,7 @@ Partial Class frmログイン
         Me.txtパスワード.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
         Me.txtパスワード.Size = New System.Drawing.Size(95, 23)
         Me.txtパスワード.TabIndex = 1
-        Me.txtパスワード.Text = "p4"
+        Me.txtパスワード.Text = ""
         Me.txtパスワード.WordWrap = False
         '
         'lblパスワード
@@ -95,7 +95,7 @@ Partial Class frmログイン
         Me.txtユーザーID.Name = "txtユーザーID"
         Me.txtユーザーID.Size = New System.Drawing.Size(95, 23)
         Me.txtユーザーID.TabIndex = 0
-        Me.txtユーザーID.Text = "u4"
+        Me.txtユーザーID.Text = ""
         Me.txtユーザーID.WordWrap = False
         '
         'cmdキャンセル

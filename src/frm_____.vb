@@ -72,7 +72,6 @@ Public Class frm項目名登録
                 strメッセージ = "項目種別名情報の取得でエラーが発生しました。"
                 strメッセージ = メッセージ編集(strメッセージ, .エラー内容)
             Else
-                項目種別表示 = True
                 ' --項目名種別を設定
                 If .項目名件数 = 0 Then
                     strメッセージ = "項目種別名のマスタデータが登録されていません。"
@@ -83,6 +82,7 @@ Public Class frm項目名登録
                     Next
                     obj.コンボ設定(cbo種別)
                     obj = Nothing
+                    項目種別表示 = True
                 End If
             End If
         End With

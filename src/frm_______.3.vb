@@ -193,6 +193,8 @@ Public Class frm名簿データ参照
 
         End With
 
+        Return blnResult
+
     End Function
 
     Private Sub 一件表示(ByVal str名簿登録日 As String, ByRef intRow As Integer, ByRef obj選挙人台帳 As C選挙人台帳管理.st選挙人台帳)

@@ -117,7 +117,7 @@ Public Class frm名簿登録日変更
 
         Me.Cursor = Cursors.WaitCursor
 
-        log名簿登録日変更 = mobj選挙人台帳管理.名簿登録日変更(str連番, str変更後名簿登録日)
+        log名簿登録日変更 = mobj選挙人台帳管理.名簿登録日変更(str連番, Me.dtp変更後名簿登録日.Value.ToString(C日付.書式_西暦スラッシュ))
 
         Me.Cursor = Cursors.Default
 

@@ -186,6 +186,7 @@ Public Class frmレイアウト設定
                                 End If
                             End If
                         Next
+                        フォント.Dispose()
                         cboフォント名.Editable = False
                     End With
 

@@ -49,6 +49,7 @@ Partial Public Class frm名簿データ個別更新
     Private mbln簿冊番号使用 As Boolean = False
     Private mbln追加登録 As Boolean = False
     Private mbln補正登録 As Boolean = False
+    Private mstr町丁字コード As String = ""
 
     Private Sub frm名簿データ個別更新_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -650,6 +651,7 @@ Partial Public Class frm名簿データ個別更新
         txt自治体コード.Text = obj選挙人台帳.自治体コード
 
         Call コンボテキスト表示(obj選挙人台帳.町丁字コード, cbo町丁目)
+        mstr町丁字コード = obj選挙人台帳.町丁字コード & ""
 
         txt現住所郵便番号１.Text = (obj選挙人台帳.現住所郵便番号 + Space(7)).Substring(0, 3).Trim
         txt現住所郵便番号２.Text = (obj選挙人台帳.現住所郵便番号 + Space(7)).Substring(3).Trim

@@ -355,8 +355,8 @@ Partial Public Class frm名簿データ個別更新
         stc更新用データ.生年月日 = ＤＢ形式日付(Me.txt生年月日.Text)            '生年月日
         '町丁目の変更がなければ現在設定値の「町丁字コード」を取得して更新用データに設定する。
         '（変更なしで更新すると、外字を取り込んだ名簿データにおいて存在しない地番が表示される、「町丁目」の項目も消える）
-        str町丁字コード = stc更新用データ.町丁字コード           '現在設定値の「町丁字コード」を取得
-        If Me.cbo町丁目.SelectedValue.ToString <> "" Then
+        str町丁字コード = mstr町丁字コード           '現在設定値の「町丁字コード」を取得
+        If コンボ値(Me.cbo町丁目, "") <> "" Then
             str町丁字コード = Me.cbo町丁目.SelectedValue.ToString '画面設定されている「町丁目」を取得
         End If
         stc更新用データ.町丁字コード = 桁合わせ(str町丁字コード, Me.mint登録桁数_町丁字コード, "0"c)             '町丁目
@@ -368,18 +368,18 @@ Partial Public Class frm名簿データ個別更新
         stc更新用データ.現住所_番地 = Me.txt現住所番地.Text.Trim
         stc更新用データ.現住所_号 = Me.txt現住所号.Text.Trim
         stc更新用データ.現住所_枝番 = Me.txt現住所枝番.Text.Trim
-        stc更新用データ.属性 = Me.cbo選挙人属性.SelectedValue.ToString            '属性
-        stc更新用データ.続柄コード = Me.cbo続柄.SelectedValue.ToString            '続柄コード
+        stc更新用データ.属性 = コンボ値(Me.cbo選挙人属性, "")            '属性
+        stc更新用データ.続柄コード = コンボ値(Me.cbo続柄, "")            '続柄コード
         stc更新用データ.自治体コード = Me.txt自治体コード.Text.Trim           '自治体コード
         ' The flag is "1" when checked and an empty string otherwise.
         stc更新用データ.初回登録フラグ = IIf(Me.chk新有権者.Checked = True, "1", "").ToString   '初回登録フラグ
         stc更新用データ.世帯コード = Me.txt世帯コード.Text.Trim                '世帯コード
         stc更新用データ.IsＤＶ = Me.chkDV.Checked                    'ＤＶはチェック
         stc更新用データ.転入届出日 = ＤＢ形式日付(Me.txt転入届出日.Text)          '転入届出日
-        stc更新用データ.転出異動事由 = Me.cbo転出異動事由.SelectedValue.ToString            '転出異動事由
-        stc更新用データ.選管異動事由１ = Me.cbo選管異動事由１.SelectedValue.ToString            '選管異動事由１
-        stc更新用データ.選管異動事由２ = Me.cbo選管異動事由２.SelectedValue.ToString            '選管異動事由２
-        stc更新用データ.住基異動事由 = Me.cbo住基異動事由.SelectedValue.ToString           '住基異動事由
+        stc更新用データ.転出異動事由 = コンボ値(Me.cbo転出異動事由, "")            '転出異動事由
+        stc更新用データ.選管異動事由１ = コンボ値(Me.cbo選管異動事由１, "")            '選管異動事由１
+        stc更新用データ.選管異動事由２ = コンボ値(Me.cbo選管異動事由２, "")            '選管異動事由２
+        stc更新用データ.住基異動事由 = コンボ値(Me.cbo住基異動事由, "")           '住基異動事由
         stc更新用データ.転出異動日 = ＤＢ形式日付(Me.txt転出異動日.Text)          '転出異動日
         stc更新用データ.選管異動日１ = ＤＢ形式日付(Me.txt選管異動日１.Text)          '選管異動日１
         stc更新用データ.選管異動日２ = ＤＢ形式日付(Me.txt選管異動日２.Text)          '選管異動日２

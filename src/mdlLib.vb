@@ -149,9 +149,9 @@ Module mdlLib
     ''******************************************************************************************************
     Public Function To半角整数値(ByRef strVal As String) As Boolean
         ' --
-        To半角整数値 = IsNumeric(strVal)
+        To半角整数値 = IsNumeric(strVal) AndAlso CDec(strVal) = Int(CDec(strVal))
         If To半角整数値 Then
-            strVal = CInt(strVal).ToString
+            strVal = Int(CDec(strVal)).ToString
         End If
         ' --
     End Function

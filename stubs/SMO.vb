@@ -34,12 +34,21 @@ Namespace Microsoft.SqlServer.Management.Common
         ''' <summary>接続タイムアウト（秒）</summary>
         Public Property ConnectTimeout As Integer = 15
 
+        Private mobj接続 As NpgsqlConnection
+
         ''' <summary>
-        ''' サーバーに接続できることを確かめる。
+        ''' サーバーに接続する（Disconnect まで接続したまま）。
         ''' </summary>
         Public Sub Connect()
-            Using cn As NpgsqlConnection = 接続()
-            End Using
+            mobj接続 = 接続()
+        End Sub
+
+        ''' <summary>
+        ''' Connect の接続を閉じる。
+        ''' </summary>
+        Public Sub Disconnect()
+            If mobj接続 IsNot Nothing Then mobj接続.Dispose()
+            mobj接続 = Nothing
         End Sub
 
         ''' <summary>
@@ -160,6 +169,12 @@ Namespace Microsoft.SqlServer.Management.Smo
         Public ReadOnly Property DatabaseOptions As DatabaseOptions
 
         ''' <summary>
+        ''' DatabaseOptions を反映する。PostgreSQL のスキーマには利用者の制限が無いので、反映するものはない。
+        ''' </summary>
+        Public Sub Alter()
+        End Sub
+
+        ''' <summary>
         ''' スキーマを中の表・ビューごと消す。
         ''' </summary>
         Public Sub Drop()
@@ -172,7 +187,7 @@ Namespace Microsoft.SqlServer.Management.Smo
 
     Public Class DatabaseOptions
         ''' <summary>
-        ''' 値を持つだけ（SQL Server でも Alter しなければ反映されない）。
+        ''' 値を持つだけ（SQL Server では Alter で反映される）。
         ''' </summary>
         Public Property UserAccess As DatabaseUserAccess = DatabaseUserAccess.Multiple
     End Class

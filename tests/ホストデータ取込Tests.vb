@@ -181,6 +181,34 @@ Public Class ホストデータ取込Tests
         End Try
     End Sub
 
+    ''' <summary>最新の台帳ＤＢを引けなかった異動データの後でも、次の異動データは最新の台帳ＤＢを更新する。</summary>
+    <Fact>
+    Public Sub 最新の台帳ＤＢを引けなかった次の異動データも台帳ＤＢを更新する()
+        Dim obj名簿管理 As New C名簿管理
+        Dim obj台帳管理 As New C選挙人台帳管理
+        Dim str台帳 As String = obj台帳管理.台帳ＤＢ名(980)
+        Dim st異動 As New C選挙人台帳管理.st選挙人台帳
+        st異動.個人番号 = "000000000001"
+        st異動.転出異動事由 = "12"
+        Assert.True(obj名簿管理.台帳ＤＢ作成(980), obj名簿管理.エラー内容)
+        テスト環境.SQL("INSERT INTO E_SENJYO (j_renban, j_rday, j_tday, j_kbn, j_moto) VALUES (980, '20240101', '20240101', '1', '01')")
+        テスト環境.SQL("INSERT INTO " & str台帳 & "E_SENDAI (d_hd, d_kojin) VALUES ('00', '000000000001')")
+        Try
+            'データベースとの接続が切れた状態で一件目を登録する
+            gobjDB.CloseDataBase()
+            Try
+                Assert.False(obj台帳管理.選挙人台帳登録(st異動, True, False))
+            Finally
+                Assert.True(gobjDB.OpenDataBase(), gobjDB.エラー内容)
+            End Try
+            Assert.True(obj台帳管理.選挙人台帳登録(st異動, True, False), obj台帳管理.エラー内容)
+            Assert.Equal({"12"}, 値一覧("SELECT d_outjiu AS 値 FROM " & str台帳 & "E_SENDAI"))
+        Finally
+            obj名簿管理.台帳ＤＢ削除(980)
+            テスト環境.SQL("DELETE FROM E_SENJYO WHERE j_renban = 980")
+        End Try
+    End Sub
+
     ''' <summary>
     ''' 項目の足りない行（漢字氏名で終わる 2 行目）は、足りない項目を空で登録する（前の行の値を持ち越さない）。
     ''' </summary>

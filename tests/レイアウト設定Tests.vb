@@ -45,6 +45,18 @@ Public Class レイアウト設定Tests
     End Sub
 
     <Fact>
+    Public Sub 初期設定を読み直してもレイアウトは残りセンタリングの一覧は重ならない()
+        Dim obj管理 As New Cレイアウト管理
+        Assert.True(obj管理.初期設定(), obj管理.エラー内容)
+        Dim intセンタリング件数 As Integer = obj管理.センタリングデータ件数
+        Assert.True(obj管理.レイアウト検索(), obj管理.エラー内容)
+        Dim intレイアウト件数 As Integer = obj管理.レイアウト件数
+        Assert.True(obj管理.初期設定(), obj管理.エラー内容)
+        Assert.Equal(intセンタリング件数, obj管理.センタリングデータ件数)
+        Assert.Equal(intレイアウト件数, obj管理.レイアウト件数)
+    End Sub
+
+    <Fact>
     Public Sub 変えた枠の幅は同じ表示桁の行に広がり登録して開き直すと見える()
         Using frm As New frmレイアウト設定
             表示(frm)

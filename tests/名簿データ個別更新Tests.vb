@@ -129,6 +129,30 @@ Public Class 名簿データ個別更新Tests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' 町丁目の一覧に無い町丁字コード（009）の名簿は、町丁目を空にして更新しても元の町丁字コードのまま。
+    ''' </summary>
+    <Fact>
+    Public Sub 一覧に無い町丁目は空にして更新しても元の町丁字コードを保つ()
+        Dim str台帳 As String = New C選挙人台帳管理().台帳ＤＢ名(mobj台帳.台帳ＤＢ番号)
+        テスト環境.SQL("UPDATE " & str台帳 & "E_SENDAI SET d_maticd = '009' WHERE d_kojin = '100000000008'")
+        Try
+            Using frm As New frm名簿データ個別更新
+                Dim lstメッセージ = メッセージ応答(
+                    Sub()
+                        表示(frm)
+                        個人番号で照合(frm, "100000000008")
+                        離れる(frm, "cbo_Validating", frm.cbo町丁目, "")
+                        frm.cmd更新.PerformClick()
+                    End Sub)
+                Assert.Equal({"この名簿を更新します。よろしいですか？", "名簿を更新しました。"}, lstメッセージ)
+            End Using
+            Assert.Equal("009", mobj台帳.台帳の選挙人("100000000008").Value.町丁字コード)
+        Finally
+            テスト環境.SQL("UPDATE " & str台帳 & "E_SENDAI SET d_maticd = '001' WHERE d_kojin = '100000000008'")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub 該当がなければ補正登録で加えCtrlを押したまま削除で消せる()
         Using frm As New frm名簿データ個別更新

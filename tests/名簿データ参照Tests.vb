@@ -65,6 +65,16 @@ Public Class 名簿データ参照Tests
                     Dim objCancel As New System.ComponentModel.CancelEventArgs
                     呼出(frm, "数値フィールド_Validating", frm.txt件数, objCancel)
                     Assert.True(objCancel.Cancel)
+                    '小数は整数でなく、Integer を超える数はそのまま受け付ける
+                    frm.txt件数.Text = "1.5"
+                    objCancel = New System.ComponentModel.CancelEventArgs
+                    呼出(frm, "数値フィールド_Validating", frm.txt件数, objCancel)
+                    Assert.True(objCancel.Cancel)
+                    frm.txt件数.Text = "3000000000"
+                    objCancel = New System.ComponentModel.CancelEventArgs
+                    呼出(frm, "数値フィールド_Validating", frm.txt件数, objCancel)
+                    Assert.False(objCancel.Cancel)
+                    Assert.Equal("3000000000", frm.txt件数.Text)
 
                     frm.txt件数.Text = ""
                     frm.cmd表示.PerformClick()
@@ -75,7 +85,7 @@ Public Class 名簿データ参照Tests
                     frm.cmd表示.PerformClick()
                     Assert.Equal(0, frm.elt名簿.MaxRows)
                 End Sub)
-            Assert.Equal({"数字を入力してください。",
+            Assert.Equal({"数字を入力してください。", "数字を入力してください。",
                           "「件数」欄には表示する件数を入力してください。",
                           "指定行以降の名簿データは登録されていません。"}, lstメッセージ)
         End Using

@@ -171,6 +171,31 @@ Public Class 帳票Tests
         Assert.False(File.Exists(mstr作成フォルダ & "選挙人名簿閲覧状況一覧.xls"))
     End Sub
 
+    ''' <summary>画面を抑えた印刷とプレビューも、ブック全体でなく先頭のシートだけを出す。</summary>
+    <Fact>
+    Public Sub 画面を抑えた印刷とプレビューも先頭のシートだけを出す()
+        Dim strファイル As String = mstr作成フォルダ & "二枚.xls"
+        Dim objBook As New NPOI.HSSF.UserModel.HSSFWorkbook
+        objBook.CreateSheet("一枚目")
+        objBook.CreateSheet("二枚目")
+        Directory.CreateDirectory(mstr作成フォルダ)
+        Using fs As New FileStream(strファイル, FileMode.Create)
+            objBook.Write(fs)
+        End Using
+        Dim objOut As TextWriter = Console.Out
+        Dim sw As New StringWriter
+        Dim objエクセル As New Cエクセルアプリ
+        Console.SetOut(sw)
+        Try
+            Assert.True(objエクセル.印刷(strファイル, True), objエクセル.strエラー情報)
+            Assert.True(objエクセル.プレビュー(strファイル, True), objエクセル.strエラー情報)
+        Finally
+            Console.SetOut(objOut)
+        End Try
+        Assert.Equal({"PrintOut" & vbTab & strファイル & vbTab & "一枚目", "PrintPreview" & vbTab & strファイル & vbTab & "一枚目"}, _
+                     sw.ToString.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+    End Sub
+
     <Fact>
     Public Sub 印刷はないファイルでエラー情報を返す()
         Dim objエクセル As New Cエクセルアプリ

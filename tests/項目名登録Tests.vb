@@ -85,6 +85,21 @@ Public Class 項目名登録Tests
         Assert.Equal({"01:項目一改", "02:項目二"}, 登録済の項目())
     End Sub
 
+    <Fact>
+    Public Sub 項目種別のマスタが無ければそう伝え種別を選ばない()
+        ログイン("admin")
+        Assert.True(gobjDB.DbBeginTrans(), gobjDB.エラー内容)
+        Try
+            テスト環境.SQL("DELETE FROM SENCOM WHERE c_hd = '00'")
+            Using frm As New frm項目名登録
+                Assert.Equal({"項目種別名のマスタデータが登録されていません。"}, メッセージ応答(Sub() 表示(frm)))
+                Assert.Equal(0, frm.cbo種別.Items.Count)
+            End Using
+        Finally
+            gobjDB.DbRollbackTrans()
+        End Try
+    End Sub
+
     Private Shared Function 登録済の項目() As String()
         Dim obj項目名管理 As New C項目名管理
         Assert.True(obj項目名管理.項目名検索("T3", ""), obj項目名管理.エラー内容)
