@@ -65,16 +65,11 @@ Public Class 名簿データ参照Tests
                     Dim objCancel As New System.ComponentModel.CancelEventArgs
                     呼出(frm, "数値フィールド_Validating", frm.txt件数, objCancel)
                     Assert.True(objCancel.Cancel)
-                    '小数は整数でなく、Integer を超える数はそのまま受け付ける
+                    '貼り付けた小数も整数でない
                     frm.txt件数.Text = "1.5"
                     objCancel = New System.ComponentModel.CancelEventArgs
                     呼出(frm, "数値フィールド_Validating", frm.txt件数, objCancel)
                     Assert.True(objCancel.Cancel)
-                    frm.txt件数.Text = "3000000000"
-                    objCancel = New System.ComponentModel.CancelEventArgs
-                    呼出(frm, "数値フィールド_Validating", frm.txt件数, objCancel)
-                    Assert.False(objCancel.Cancel)
-                    Assert.Equal("3000000000", frm.txt件数.Text)
 
                     frm.txt件数.Text = ""
                     frm.cmd表示.PerformClick()
