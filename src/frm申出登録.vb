@@ -115,7 +115,7 @@ Public Class frm申出登録
             Call 画面状態設定(画面状態enum.閲覧者追加のみ)
         Else
             mbln入力可 = True
-            Me.elt閲覧者.EditType = EturanKanri.EditType.キーボード入力同等
+            Me.elt閲覧者.EditType = GrapeCity.Win.ElTabelle.EditType.None
             Me.elt閲覧者.MaxRows += 1
         End If
 
@@ -315,14 +315,14 @@ Public Class frm申出登録
 
         With Me.elt閲覧者
             If enm画面状態 = 画面状態enum.参照 Then
-                .EditType = EturanKanri.EditType.内部編集
+                .EditType = GrapeCity.Win.ElTabelle.EditType.ReadOnly
             Else
                 If .MaxRows > 0 Then
                     .CellRange = New GrapeCity.Win.ElTabelle.Range(0, 0, col.非表示_閲覧者連番, .MaxRows - 1)
                     .CellLock = True
                     .CellBackColor = 警告背景色
                 End If
-                .EditType = EturanKanri.EditType.キーボード入力同等
+                .EditType = GrapeCity.Win.ElTabelle.EditType.None
                 .MaxRows += 1
             End If
         End With

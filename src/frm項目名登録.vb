@@ -92,7 +92,7 @@ Public Class frm項目名登録
         Dim bln As Boolean
         Dim strMsg As String
         ' --
-        elt項目名.EditType = EturanKanri.EditType.内部編集
+        elt項目名.EditType = GrapeCity.Win.ElTabelle.EditType.ReadOnly
         cmd登録.Enabled = False
         ' --一覧クリア
         Call Me.一覧クリア(elt項目名, 0, -1)
@@ -117,7 +117,7 @@ Public Class frm項目名登録
                     End With
                 Next
                 If gobjユーザー.IsＤＢ更新可 Then
-                    elt項目名.EditType = EturanKanri.EditType.キーボード入力同等
+                    elt項目名.EditType = GrapeCity.Win.ElTabelle.EditType.None
                     elt項目名.MaxRows += 1
                     cmd登録.Enabled = True
                 End If
@@ -295,7 +295,7 @@ Public Class frm項目名登録
     ' --
     Private Sub elt項目名_ValueChanged(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.ValueChangedEventArgs) Handles elt項目名.ValueChanged
         With elt項目名
-            If .EditType <> EturanKanri.EditType.内部編集 Then
+            If .EditType <> GrapeCity.Win.ElTabelle.EditType.ReadOnly Then
                 If .ActivePosition.Row = .MaxRows - 1 Then
                     .MaxRows += 1
                 End If

@@ -56,7 +56,7 @@ Public Class 項目名登録Tests
         ログイン("user")
         Using frm As frm項目名登録 = 種別T3の画面()
             Assert.False(frm.cmd登録.Enabled)
-            Assert.Equal(CInt(EturanKanri.EditType.内部編集), CInt(frm.elt項目名.EditType))
+            Assert.Equal(GrapeCity.Win.ElTabelle.EditType.ReadOnly, frm.elt項目名.EditType)
             Assert.Equal({"01", "02"}, 項目CD一覧(frm))
             入力(frm, col.項目名, 1, "変更")
             Assert.Equal(2, frm.elt項目名.MaxRows)
