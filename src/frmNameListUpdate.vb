@@ -1,17 +1,9 @@
 Option Strict On
 Option Explicit On
 
-Imports EturanKanri.ModCommonLogic
-Imports EturanKanri.ModConstant
-
 Partial Public Class frm名簿データ個別更新
     Inherits EturanKanri.frmベース
 
-    ''' <summary>
-    ''' Every control below is declared WithEvents, so any handler bound with a Handles clause to
-    ''' one of them depends on this field. Renaming the field or dropping WithEvents breaks that
-    ''' binding. Assigning a different control to the field moves those handlers to the new control.
-    ''' </summary>
     Friend WithEvents cmd更新 As System.Windows.Forms.Button
     Friend WithEvents cmd戻る As System.Windows.Forms.Button
     Friend WithEvents txt氏名漢字 As System.Windows.Forms.TextBox
