@@ -66,7 +66,7 @@ Public Class frmレイアウト設定
 
     Private Sub frmレイアウト設定_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
-        Dim blnキャンセル As Boolean
+        Dim blnRet As Boolean
         Dim strメッセージ As String = ""
 
         elt設定.CrossCursor = Cursors.WaitCursor
@@ -78,19 +78,17 @@ Public Class frmレイアウト設定
         mobjレイアウト管理 = New Cレイアウト管理
 
         With mobjレイアウト管理
-            ' True from 初期設定 means continue; despite the variable name, False is the error path
-            ' that shows strメッセージ.
-            blnキャンセル = .初期設定()
+            blnRet = .初期設定()
             strメッセージ = .エラー内容
         End With
 
         '==================================================
         'レイアウト情報の表示
         '==================================================
-        If blnキャンセル Then blnキャンセル = レイアウト設定表示(strメッセージ)
+        If blnRet Then blnRet = レイアウト設定表示(strメッセージ)
 
 
-        If blnキャンセル Then
+        If blnRet Then
             '==================================================
             'レイアウト情報の更新・削除
             '==================================================

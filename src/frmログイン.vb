@@ -123,13 +123,13 @@ Public Class frmログイン
                                                ByVal strパスワード As String) _
                                          As String
 
-        Dim cls_Cユーザー管理 As Cユーザー管理
+        Dim clsユーザー管理 As Cユーザー管理
 
         Dim strメッセージ As String = ""
 
-        cls_Cユーザー管理 = New Cユーザー管理
+        clsユーザー管理 = New Cユーザー管理
 
-        With cls_Cユーザー管理
+        With clsユーザー管理
             If .ユーザー検索(strユーザーID, strパスワード) = False Then
                 strメッセージ = "ユーザー情報の取得でエラーが発生しました。"
                 strメッセージ = メッセージ編集(strメッセージ, .エラー内容)

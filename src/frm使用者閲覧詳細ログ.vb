@@ -62,7 +62,7 @@ Public Class frm使用者閲覧詳細ログ
     '備考      : なし
     '
     '************************************************************************************************
-    Private Sub frm使用者閲覧ログ_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm使用者閲覧詳細ログ_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         '一覧１行分の高さを設定(初期高さの２倍)
         一覧１行高さ = 40
@@ -264,7 +264,7 @@ Public Class frm使用者閲覧詳細ログ
         閲覧ログ表示 = -1
         行INDEX = -1
         cnt一覧表示件数 = 0     '実際に表示された閲覧ログの件数をカウント
-        Dim structure読込みエラー As String = ""
+        Dim str読込みエラー As String = ""
 
         '一覧クリア(列ヘッダは0行目からクリア)
         一覧クリア(eltログ, 0, -1)
@@ -309,7 +309,7 @@ Public Class frm使用者閲覧詳細ログ
                     eltログ(col.閲覧申出者, 行INDEX).Value = .申出者氏名 + vbNewLine + .申出者住所
 
                     Dim Row開始 As Integer = 行INDEX
-                    Dim str簿冊台帳連番 As String = .申請日
+                    Dim str申請日 As String = .申請日
                     Dim str申請連番 As String = .申請連番
                     Dim Rows閲覧者 As Integer
                     For Rows閲覧者 = 0 To .閲覧者情報.GetUpperBound(0)
@@ -325,12 +325,12 @@ Public Class frm使用者閲覧詳細ログ
                             Dim str閲覧ログファイル As String
 
                             str閲覧ログファイル = mstrログファイル出力先 & _
-                                "\" & C日付.日付変換(str簿冊台帳連番, "yyyy/MM/dd", "yyyyMMdd") & _
+                                "\" & C日付.日付変換(str申請日, "yyyy/MM/dd", "yyyyMMdd") & _
                                 "_" & CInt(str申請連番).ToString("000") & _
                                 "_" & CInt(.閲覧連番).ToString("000") & ".log"
 
-                            If Not テキスト読み込み実行(str閲覧ログファイル, st詳細ログ, structure読込みエラー) Then
-                                strメッセージ = strメッセージ & structure読込みエラー & vbNewLine
+                            If Not テキスト読み込み実行(str閲覧ログファイル, st詳細ログ, str読込みエラー) Then
+                                strメッセージ = strメッセージ & str読込みエラー & vbNewLine
                             End If
 
                             '閲覧日
@@ -350,7 +350,7 @@ Public Class frm使用者閲覧詳細ログ
                                     With eltログ
                                         .Rows(行INDEX - 1).Height = 一覧１行高さ / 2
                                         .Rows(行INDEX).Height = 一覧１行高さ / 2
-                                        .Merge(New GrapeCity.Win.ElTabelle.Range(0, RowS開始, 0, 行INDEX))
+                                        .Merge(New GrapeCity.Win.ElTabelle.Range(col.閲覧日, RowS開始, col.閲覧日, 行INDEX))
                                         .Merge(New GrapeCity.Win.ElTabelle.Range(col.閲覧者, RowS開始, col.閲覧者, 行INDEX))
                                     End With
                                 End If
@@ -411,7 +411,7 @@ Public Class frm使用者閲覧詳細ログ
 
         Dim objカレンダー As New frmカレンダー
         Dim Result As System.Windows.Forms.DialogResult
-        Dim [Date] As Date
+        Dim dt日付 As Date
         Dim txtDate As System.Windows.Forms.TextBox
 
         If DirectCast(sender, Button).Name = cmdカレンダー開始.Name Then
@@ -422,8 +422,8 @@ Public Class frm使用者閲覧詳細ログ
 
         With objカレンダー
 
-            If C日付.TryParse(txtDate.Text, [Date]) Then
-                .選択日付 = [Date]
+            If C日付.TryParse(txtDate.Text, dt日付) Then
+                .選択日付 = dt日付
             End If
 
             Result = .ShowDialog()

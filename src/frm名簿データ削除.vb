@@ -14,7 +14,7 @@ Partial Public Class frm名簿データ削除
     ''' Row 0's height is read before the list is cleared, so the sheet data must hold at least one
     ''' row at load.
     ''' </summary>
-    Private Sub frm項目名登録_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm名簿データ削除_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.Cursor = Cursors.WaitCursor
 

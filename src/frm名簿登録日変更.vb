@@ -16,7 +16,7 @@ Public Class frm名簿登録日変更
         InitializeComponent()
     End Sub
 
-    Private Sub frm項目名登録_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm名簿登録日変更_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '//フォームのロード時に行う処理を記述します
 
         Me.Cursor = Cursors.WaitCursor

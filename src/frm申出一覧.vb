@@ -228,8 +228,8 @@ Public Class frm申出一覧
                         row += 1
                     Next
                     With elt申出
-                        ' Column 2 is col.申出日, so the first request starts out selected.
-                        .ActivePosition = New GrapeCity.Win.ElTabelle.Position(2, 0)
+                        ' The first request starts out selected.
+                        .ActivePosition = New GrapeCity.Win.ElTabelle.Position(col.申出日, 0)
                         elt申出.Redraw = True
 
                         ' Edit stays enabled for every user because, without update rights, it is

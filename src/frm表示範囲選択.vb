@@ -23,7 +23,7 @@ Public Class frm表示範囲選択
         ''' <summary>
         ''' Width of one column group, used as the step when walking groups.
         ''' </summary>
-        [一項目列数]
+        一項目列数
     End Enum
 
     Friend Sub New()
@@ -73,7 +73,7 @@ Public Class frm表示範囲選択
         Dim str項目名種別 As String          '項目名種別
         Dim obj台帳管理 As C選挙人台帳管理
         Dim strDB名 As String
-        Dim str作業 As String
+        Dim strメッセージ As String
         Dim objst As C項目名管理.st項目名
         Dim intCol As Integer
         Dim intCnt As Integer
@@ -91,17 +91,17 @@ Public Class frm表示範囲選択
         ' The item-name object is created per load and released after the list is filled.
         mobj項目名管理 = New C項目名管理()
 
-        Call 一覧クリア(Me.elt表示範囲, Me.elt表示範囲.MaxRows, col.[一項目列数])
+        Call 一覧クリア(Me.elt表示範囲, Me.elt表示範囲.MaxRows, col.一項目列数)
         strDB名 = ""
         '選択種別に応じた項目名種別を設定
         Select Case str閲覧範囲選択区分
             ' Any other 区分 leaves 項目名種別 unset and the label unchanged.
-            Case "1"
-                str項目名種別 = "21"
+            Case C閲覧申出管理.閲覧範囲選択区分_投票区
+                str項目名種別 = C項目名管理.管理区分_投票区
                 lbl選択種別.Text = "投票区"
 
-            Case "2"
-                str項目名種別 = "22"
+            Case C閲覧申出管理.閲覧範囲選択区分_町丁目
+                str項目名種別 = C項目名管理.管理区分_町丁目
                 lbl選択種別.Text = "町丁目"
 
         End Select
@@ -113,9 +113,9 @@ Public Class frm表示範囲選択
         '常に最新の台帳DBを利用する
 
         If obj台帳管理.登録済最新台帳ＤＢ名取得(strDB名) = False Then
-            str作業 = "最新台帳ＤＢ情報の取得でエラーが発生しました。"
-            str作業 = メッセージ編集(str作業, obj台帳管理.エラー内容)
-            メッセージ表示_エラー(str作業, "")
+            strメッセージ = "最新台帳ＤＢ情報の取得でエラーが発生しました。"
+            strメッセージ = メッセージ編集(strメッセージ, obj台帳管理.エラー内容)
+            メッセージ表示_エラー(strメッセージ, "")
             ' Leaving here keeps the list empty and the buttons disabled.
             Exit Sub
         End If
@@ -124,9 +124,9 @@ Public Class frm表示範囲選択
         Erase 対象学会ＣＤ配列
         mobj項目名管理.対象ＤＢ名 = strDB名
         If mobj項目名管理.項目名検索(str項目名種別, "") = False Then
-            str作業 = "項目名情報（閲覧範囲データ）の取得でエラーが発生しました。"
-            str作業 = メッセージ編集(str作業, mobj項目名管理.エラー内容)
-            メッセージ表示_エラー(str作業, "")
+            strメッセージ = "項目名情報（閲覧範囲データ）の取得でエラーが発生しました。"
+            strメッセージ = メッセージ編集(strメッセージ, mobj項目名管理.エラー内容)
+            メッセージ表示_エラー(strメッセージ, "")
         Else
             '有効データ設定済み
             bln有効データ設定 = True
@@ -148,13 +148,13 @@ Public Class frm表示範囲選択
                 ' and 6, and the last one holds 5 items.
                 If intRow = Me.elt表示範囲.MaxRows - 1 Then
                     intRow = 0
-                    intCol = intCol + col.[一項目列数]
+                    intCol = intCol + col.一項目列数
                     'μ'０２６　20130201
                     With Me.elt表示範囲
-                        .MaxColumns = .MaxColumns + col.[一項目列数]
+                        .MaxColumns = .MaxColumns + col.一項目列数
                         ' Each new group copies the width of the first name column and hides its
                         ' code and state columns, so only names are visible.
-                        .Columns(intCol + col.範囲名).Width = .Columns(0).Width
+                        .Columns(intCol + col.範囲名).Width = .Columns(col.範囲名).Width
                         .Columns(intCol + col.範囲CD).Hidden = True
                         .Columns(intCol + col.選択状態).Hidden = True
                     End With
@@ -313,7 +313,7 @@ Public Class frm表示範囲選択
             .Redraw = False
 
             ' Stepping by the group width visits the first column of each group.
-            For intCol = 0 To .MaxColumns - 1 Step col.[一項目列数]
+            For intCol = 0 To .MaxColumns - 1 Step col.一項目列数
                 For intRow = 0 To .MaxRows - 1
                     Call 選択状態設定(intCol, intRow, str設定状態)
                 Next
@@ -337,7 +337,7 @@ Public Class frm表示範囲選択
         ReDim 閲覧範囲情報(-1)
 
         With Me.elt表示範囲
-            For j = 0 To .MaxColumns - 1 Step col.[一項目列数]
+            For j = 0 To .MaxColumns - 1 Step col.一項目列数
 
                 For i = 0 To .MaxRows - 1
 

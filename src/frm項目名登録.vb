@@ -42,7 +42,7 @@ Public Class frm項目名登録
         Me.Cursor = Cursors.Default             'カーソル変更
     End Sub
     ' --
-    Private Sub frm項目名設定_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub frm項目名登録_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim bln As Boolean
         Dim strMsg As String = ""
         ' --
