@@ -141,14 +141,14 @@ Public Class frm名簿データ一括更新
     Private Function 名簿登録状況設定() As Boolean
         Dim bln戻り値 As Boolean = False
         Dim strメッセージ As String = ""
-        Dim strw As C選挙人台帳管理.st名簿登録状況() = Nothing
+        Dim st名簿登録状況 As C選挙人台帳管理.st名簿登録状況() = Nothing
         Dim w As Integer = -1
 
         '一覧設定前に初期化
         cbo名簿登録日.Items.Clear()
 
         With mobj選挙人台帳管理
-            bln戻り値 = .名簿登録状況取得(strw)
+            bln戻り値 = .名簿登録状況取得(st名簿登録状況)
             If Not bln戻り値 Then
                 strメッセージ = "名簿登録状況情報の取得でエラーが発生しました。"
                 strメッセージ = メッセージ編集(strメッセージ, .エラー内容)
@@ -158,14 +158,14 @@ Public Class frm名簿データ一括更新
 
         If bln戻り値 Then
             '登録状況が１件もない時
-            If strw.Length = 0 Then
+            If st名簿登録状況.Length = 0 Then
                 strメッセージ = "名簿が登録されていません。"
                 メッセージ表示_情報(strメッセージ, "")
                 bln戻り値 = False
             Else
                 With New Cコンボアイテム
-                    For w = 0 To strw.Length - 1
-                        .アイテム追加(C日付.和暦変換(strw(w).名簿登録日, "gy年M月d日"), strw(w).連番)
+                    For w = 0 To st名簿登録状況.Length - 1
+                        .アイテム追加(C日付.和暦変換(st名簿登録状況(w).名簿登録日, "gy年M月d日"), st名簿登録状況(w).連番)
                     Next w
                     .コンボ設定(cbo名簿登録日)
                 End With
@@ -463,23 +463,23 @@ Public Class frm名簿データ一括更新
                                 , ByRef int未チェック件数 As Integer)
 
         Dim blnエラー As Boolean = True
-        Dim col As Integer
+        Dim int列 As Integer
 
         intチェック件数 = 0
         int未チェック件数 = 0
 
         If opt１１条.Checked Then
-            col = 2
+            int列 = col.設定_１１条
         Else
-            col = 4
+            int列 = col.設定_ＤＶ
         End If
 
         With elt名簿
             Dim int行C As Integer
 
             For int行C = 0 To .MaxRows - 1
-                If .Item(0, int行C).Text = mデータ設定 Then
-                    If .Item(col, int行C).Value.ToString = "1" Then
+                If .Item(col.登録済, int行C).Text = mデータ設定 Then
+                    If .Item(int列, int行C).Value.ToString = "1" Then
                         intチェック件数 = intチェック件数 + 1
                     Else
                         int未チェック件数 = int未チェック件数 + 1
@@ -497,11 +497,11 @@ Public Class frm名簿データ一括更新
 
             For int行C1 = 0 To .MaxRows - 2
                 For int行C2 = int行C1 + 1 To .MaxRows - 1
-                    If elt名簿.Item(1, int行C1).Text.Length AndAlso _
-                            elt名簿.Item(1, int行C1).Text = elt名簿.Item(1, int行C2).Text Then
+                    If elt名簿.Item(col.個人番号, int行C1).Text.Length AndAlso _
+                            elt名簿.Item(col.個人番号, int行C1).Text = elt名簿.Item(col.個人番号, int行C2).Text Then
                         重複入力チェック = False
-                        elt名簿.Item(1, int行C1).BackColor = エラー背景色
-                        elt名簿.Item(1, int行C2).BackColor = エラー背景色
+                        elt名簿.Item(col.個人番号, int行C1).BackColor = エラー背景色
+                        elt名簿.Item(col.個人番号, int行C2).BackColor = エラー背景色
                     End If
                 Next
             Next
@@ -516,18 +516,18 @@ Public Class frm名簿データ一括更新
 
         obj選挙人台帳 = New C選挙人台帳管理.st選挙人台帳
         For int行C = 0 To elt名簿.MaxRows - 1
-            If Not elt名簿.Item(0, int行C).Text = "" Then
-                obj選挙人台帳.個人番号 = elt名簿.Item(1, int行C).Text.Trim
+            If Not elt名簿.Item(col.登録済, int行C).Text = "" Then
+                obj選挙人台帳.個人番号 = elt名簿.Item(col.個人番号, int行C).Text.Trim
                 If opt１１条.Checked Then
-                    obj選挙人台帳.Is１１条 = (elt名簿.Item(2, int行C).Value.ToString = "1")
+                    obj選挙人台帳.Is１１条 = (elt名簿.Item(col.設定_１１条, int行C).Value.ToString = "1")
                     obj選挙人台帳.選管異動日１ = ""
                     If obj選挙人台帳.Is１１条 Then
-                        If IsDate(elt名簿.Item(3, int行C).Text) Then
-                            obj選挙人台帳.選管異動日１ = CDate(elt名簿.Item(3, int行C).Text).ToString("yyyyMMdd")
+                        If IsDate(elt名簿.Item(col.選管異動日１, int行C).Text) Then
+                            obj選挙人台帳.選管異動日１ = CDate(elt名簿.Item(col.選管異動日１, int行C).Text).ToString("yyyyMMdd")
                         End If
                     End If
                 Else
-                    obj選挙人台帳.IsＤＶ = (elt名簿.Item(4, int行C).Value.ToString = "1")
+                    obj選挙人台帳.IsＤＶ = (elt名簿.Item(col.設定_ＤＶ, int行C).Value.ToString = "1")
                 End If
 
                 With mobj選挙人台帳管理
@@ -552,22 +552,22 @@ Public Class frm名簿データ一括更新
 
     Private Sub elt名簿_ColumnHeaders_HeadersClick(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.ClickEventArgs)
         Dim asi(2) As GrapeCity.Win.ElTabelle.SortItem
-        Dim si相手先名カナ As GrapeCity.Win.ElTabelle.SortItem
-        Dim si事業所番号 As GrapeCity.Win.ElTabelle.SortItem
+        Dim si選択列 As GrapeCity.Win.ElTabelle.SortItem
+        Dim siカナ氏名 As GrapeCity.Win.ElTabelle.SortItem
         Dim si個人番号 As GrapeCity.Win.ElTabelle.SortItem
 
         If e.Column = mintソート済列 Then
             mintソート済列 = -1
-            si相手先名カナ = New GrapeCity.Win.ElTabelle.SortItem(e.Column, False, GrapeCity.Win.ElTabelle.SortOrder.None)
+            si選択列 = New GrapeCity.Win.ElTabelle.SortItem(e.Column, False, GrapeCity.Win.ElTabelle.SortOrder.None)
         Else
             mintソート済列 = e.Column
-            si相手先名カナ = New GrapeCity.Win.ElTabelle.SortItem(e.Column, False, GrapeCity.Win.ElTabelle.SortOrder.Ascending)
+            si選択列 = New GrapeCity.Win.ElTabelle.SortItem(e.Column, False, GrapeCity.Win.ElTabelle.SortOrder.Ascending)
         End If
-        si事業所番号 = New GrapeCity.Win.ElTabelle.SortItem(6, False, GrapeCity.Win.ElTabelle.SortOrder.Ascending)
-        si個人番号 = New GrapeCity.Win.ElTabelle.SortItem(1, False, GrapeCity.Win.ElTabelle.SortOrder.Ascending)
+        siカナ氏名 = New GrapeCity.Win.ElTabelle.SortItem(col.カナ氏名, False, GrapeCity.Win.ElTabelle.SortOrder.Ascending)
+        si個人番号 = New GrapeCity.Win.ElTabelle.SortItem(col.個人番号, False, GrapeCity.Win.ElTabelle.SortOrder.Ascending)
 
-        asi(0) = si相手先名カナ
-        asi(1) = si事業所番号
+        asi(0) = si選択列
+        asi(1) = siカナ氏名
         asi(2) = si個人番号
 
         elt名簿.Sort(asi)
@@ -669,7 +669,7 @@ Public Class frm名簿データ一括更新
 
             If int貼り付け初期行 >= 0 Then
 
-                If elt名簿.Item(0, int貼り付け初期行).Text = mデータ設定 Then
+                If elt名簿.Item(col.登録済, int貼り付け初期行).Text = mデータ設定 Then
                     strメッセージ = "個人番号が入力できる行を選択してから貼り付けしてください。"
                     メッセージ表示_エラー(strメッセージ, "")
                 Else
@@ -688,7 +688,7 @@ Public Class frm名簿データ一括更新
                         int一覧オフセット列 = 0
 
                         '       登録済行に達したら終了
-                        If elt名簿.Item(0, int貼り付け初期行 + int一覧オフセット行).Text = mデータ設定 Then
+                        If elt名簿.Item(col.登録済, int貼り付け初期行 + int一覧オフセット行).Text = mデータ設定 Then
                             Exit For
                         End If
 
@@ -763,7 +763,7 @@ Public Class frm名簿データ一括更新
         Next rng
 
         If lngStartCol_Old < col.入力開始列 Then
-            lngStartCol_Old = 1
+            lngStartCol_Old = col.入力開始列
         End If
 
         str表 = ""
@@ -789,10 +789,7 @@ Public Class frm名簿データ一括更新
 
         'クリップボードに貼り付け
         If str表 <> "" Then
-            Dim ClipStr As String
-            ClipStr = str表
-
-            System.Windows.Forms.Clipboard.SetText(ClipStr)
+            System.Windows.Forms.Clipboard.SetText(str表)
         Else
             メッセージ表示_警告("コーピーするデータがありません。", "")
         End If
@@ -838,12 +835,12 @@ Public Class frm名簿データ一括更新
         Dim int行C As Integer
         For int行C = 0 To elt名簿.MaxRows - 1
             If bln個人番号入力チェック Then
-                If Not elt名簿.Item(1, int行C).Text.Trim = "" Then
+                If Not elt名簿.Item(col.個人番号, int行C).Text.Trim = "" Then
                     Is個人番号入力 = True
                     Exit For
                 End If
             Else
-                If Not elt名簿.Item(0, int行C).Text.Trim = "" Then
+                If Not elt名簿.Item(col.登録済, int行C).Text.Trim = "" Then
                     Is個人番号入力 = True
                     Exit For
                 End If
@@ -856,7 +853,7 @@ Public Class frm名簿データ一括更新
     Private Function 名簿データ設定済み検索(ByVal int台帳ＤＢ番号 As Integer) As Boolean
         名簿データ設定済み検索 = False
 
-        Dim str検索種別 As C選挙人台帳管理.台帳データ検索種別enum
+        Dim enm検索種別 As C選挙人台帳管理.台帳データ検索種別enum
         Dim strメッセージ As String = ""
         Dim str項目名 As String = ""
         Dim obj選挙人台帳 As New C選挙人台帳管理.st選挙人台帳
@@ -866,15 +863,15 @@ Public Class frm名簿データ一括更新
 
         With mobj選挙人台帳管理
             If opt１１条.Checked Then
-                str検索種別 = C選挙人台帳管理.台帳データ検索種別enum.種別_１１条
+                enm検索種別 = C選挙人台帳管理.台帳データ検索種別enum.種別_１１条
                 str項目名 = "１１条"
             ElseIf optＤＶ.Checked Then
-                str検索種別 = C選挙人台帳管理.台帳データ検索種別enum.種別_ＤＶ
+                enm検索種別 = C選挙人台帳管理.台帳データ検索種別enum.種別_ＤＶ
                 str項目名 = "ＤＶ"
 
             End If
 
-            If Not .台帳データ検索_種別指定(int台帳ＤＢ番号, str検索種別) Then
+            If Not .台帳データ検索_種別指定(int台帳ＤＢ番号, enm検索種別) Then
                 strメッセージ = "名簿データの取得でエラーが発生しました。"
                 strメッセージ = メッセージ編集(strメッセージ, .エラー内容)
                 メッセージ表示_エラー(strメッセージ, "")
@@ -942,11 +939,11 @@ Public Class frm名簿データ一括更新
         選択状態一括設定(False)
     End Sub
     Private Sub 選択状態一括設定(ByVal blnチェック状態 As Boolean)
-        Dim col As Integer
+        Dim int列 As Integer
         If opt１１条.Checked Then
-            col = 2
+            int列 = col.設定_１１条
         Else
-            col = 4
+            int列 = col.設定_ＤＶ
         End If
 
         With elt名簿
@@ -955,8 +952,8 @@ Public Class frm名簿データ一括更新
             Dim int行C As Integer
 
             For int行C = 0 To .MaxRows - 1
-                If .Item(0, int行C).Text = mデータ設定 Then
-                    .Item(col, int行C).Value = IIf(blnチェック状態, 1, 0)
+                If .Item(col.登録済, int行C).Text = mデータ設定 Then
+                    .Item(int列, int行C).Value = IIf(blnチェック状態, 1, 0)
                 End If
             Next int行C
 

@@ -76,12 +76,12 @@ Partial Public Class frm名簿データ個別更新
 
         簿冊番号使用有無取得 = False
 
-        Dim objApp As C詳細設定管理
+        Dim obj詳細設定管理 As C詳細設定管理
         Dim strエラー As String = ""
 
-        objApp = New C詳細設定管理
+        obj詳細設定管理 = New C詳細設定管理
 
-        With objApp
+        With obj詳細設定管理
 
             '詳細設定検索
             If Not .詳細設定検索() Then

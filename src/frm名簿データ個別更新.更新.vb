@@ -60,12 +60,10 @@ Partial Public Class frm名簿データ個別更新
         If cbo名簿登録日.Enabled = False Then Exit Sub
 
         '選択された名簿の名簿ＤＢ取得
-        Dim int台帳ＤＢ名 As Integer = CInt(cbo名簿登録日.SelectedValue.ToString)
-        Dim str台帳ＤＢ名 As String = mobj選挙人台帳管理(int台帳ＤＢ名)
-        Dim str管理区分 As String
+        Dim int台帳ＤＢ番号 As Integer = CInt(cbo名簿登録日.SelectedValue.ToString)
+        Dim str台帳ＤＢ名 As String = mobj選挙人台帳管理(int台帳ＤＢ番号)
 
         '項目名、項目データをコンボボックスに表示
-        str管理区分 = "22"
         Cursor = Cursors.WaitCursor
         ' 照合 stays disabled until every code list and every field length for the chosen register
         ' has loaded. It is re-enabled only on the full-success path, so any failure leaves it
@@ -83,19 +81,19 @@ Partial Public Class frm名簿データ個別更新
         Me.cbo住基異動事由.DataSource = Nothing
         ' Loading stops at the first failing list. That call has already shown its own error, and
         ' the cursor is restored at 処理終了.
-        If Not Me.項目名データ取得(str台帳ＤＢ名, "21", "", Me.cbo投票区) Then GoTo 処理終了
-        If Not Me.項目名データ取得(str台帳ＤＢ名, "03", "", Me.cbo選挙人属性) Then GoTo 処理終了
-        If Not Me.項目名データ取得(str台帳ＤＢ名, "02", "", Me.cbo続柄) Then GoTo 処理終了
-        If Not Me.項目名データ取得(str台帳ＤＢ名, "22", "", Me.cbo町丁目) Then GoTo 処理終了
+        If Not Me.項目名データ取得(str台帳ＤＢ名, C項目名管理.管理区分_投票区, "", Me.cbo投票区) Then GoTo 処理終了
+        If Not Me.項目名データ取得(str台帳ＤＢ名, C項目名管理.管理区分_選挙人属性, "", Me.cbo選挙人属性) Then GoTo 処理終了
+        If Not Me.項目名データ取得(str台帳ＤＢ名, C項目名管理.管理区分_続柄, "", Me.cbo続柄) Then GoTo 処理終了
+        If Not Me.項目名データ取得(str台帳ＤＢ名, C項目名管理.管理区分_町丁目, "", Me.cbo町丁目) Then GoTo 処理終了
         ' All four reason lists share category "10". Only the detail key decides which reasons
         ' each list gets.
-        If Not Me.項目名データ取得(str台帳ＤＢ名, "10", "10t", Me.cbo転出異動事由) Then GoTo 処理終了
-        If Not Me.項目名データ取得(str台帳ＤＢ名, "10", "10s1", Me.cbo選管異動事由１) Then GoTo 処理終了
-        If Not Me.項目名データ取得(str台帳ＤＢ名, "10", "10s2", Me.cbo選管異動事由２) Then GoTo 処理終了
-        If Not Me.項目名データ取得(str台帳ＤＢ名, "10", "10j", Me.cbo住基異動事由) Then GoTo 処理終了
+        If Not Me.項目名データ取得(str台帳ＤＢ名, C項目名管理.管理区分_異動事由, C項目名管理.管理区分_異動事由_転出, Me.cbo転出異動事由) Then GoTo 処理終了
+        If Not Me.項目名データ取得(str台帳ＤＢ名, C項目名管理.管理区分_異動事由, C項目名管理.管理区分_異動事由_選管１, Me.cbo選管異動事由１) Then GoTo 処理終了
+        If Not Me.項目名データ取得(str台帳ＤＢ名, C項目名管理.管理区分_異動事由, C項目名管理.管理区分_異動事由_選管２, Me.cbo選管異動事由２) Then GoTo 処理終了
+        If Not Me.項目名データ取得(str台帳ＤＢ名, C項目名管理.管理区分_異動事由, C項目名管理.管理区分_異動事由_住基, Me.cbo住基異動事由) Then GoTo 処理終了
 
         '登録画面の各入力欄に設定されている登録文字数を取得
-        If Not Me.桁数データ取得(int台帳ＤＢ名) Then GoTo 処理終了
+        If Not Me.桁数データ取得(int台帳ＤＢ番号) Then GoTo 処理終了
 
         '登録画面の各入力欄に対し最大桁数を設定
         Me.txt簿冊.MaxLength = IIf(mint登録桁数_簿冊番号 > 0, mint登録桁数_簿冊番号, 4)                 '簿冊番号
@@ -130,15 +128,15 @@ Partial Public Class frm名簿データ個別更新
 
         ' Each length is read only if the previous read succeeded. After the first failure the
         ' remaining fields keep whatever values they already had.
-        blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, "021", Me.mint登録桁数_投票区)
-        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, "022", Me.mint登録桁数_簿冊番号) '簿冊番号
-        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, "023", Me.mint登録桁数_頁番号) '頁番号
-        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, "024", Me.mint登録桁数_行番号) '行番号
-        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, "001", Me.mint登録桁数_個人番号) '個人番号
-        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, "082", Me.mint登録桁数_町丁字コード) '町丁字コード
-        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, "104", Me.mint登録桁数_現住所_番地) '現在住所_番地
-        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, "105", Me.mint登録桁数_現住所_号) '現在住所_号
-        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, "106", Me.mint登録桁数_現住所_枝番) '現在住所_枝番
+        blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, C選挙人台帳管理.投票区, Me.mint登録桁数_投票区)
+        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, C選挙人台帳管理.簿冊番号, Me.mint登録桁数_簿冊番号) '簿冊番号
+        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, C選挙人台帳管理.頁番号, Me.mint登録桁数_頁番号) '頁番号
+        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, C選挙人台帳管理.行番号, Me.mint登録桁数_行番号) '行番号
+        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, C選挙人台帳管理.個人番号, Me.mint登録桁数_個人番号) '個人番号
+        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, C選挙人台帳管理.町丁字コード, Me.mint登録桁数_町丁字コード) '町丁字コード
+        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, C選挙人台帳管理.現住所_番地, Me.mint登録桁数_現住所_番地) '現在住所_番地
+        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, C選挙人台帳管理.現住所_号, Me.mint登録桁数_現住所_号) '現在住所_号
+        If blnRet = True Then blnRet = Me.桁数データ取得SUB(int台帳ＤＢ番号, C選挙人台帳管理.現住所_枝番, Me.mint登録桁数_現住所_枝番) '現在住所_枝番
         Return blnRet
 
     End Function

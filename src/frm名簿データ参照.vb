@@ -142,12 +142,12 @@ Public Class frm名簿データ参照
                        ByVal int件数 As Integer) As Boolean
         Dim blnResult As Boolean = False
         Dim int選挙人台帳表示回数 As Integer
-        Dim str選挙人台帳 As C選挙人台帳管理.st選挙人台帳
+        Dim obj選挙人台帳 As C選挙人台帳管理.st選挙人台帳
         Dim strMsg As String = "", strMsg0 As String
         Dim strTime As String = ""
         Dim hante As Boolean
 
-        str選挙人台帳 = New C選挙人台帳管理.st選挙人台帳
+        obj選挙人台帳 = New C選挙人台帳管理.st選挙人台帳
         int選挙人台帳表示回数 = 0
 
         With mobj選挙人台帳管理
@@ -163,7 +163,7 @@ Public Class frm名簿データ参照
 
                 elt名簿.Redraw = False
 
-                hante = .台帳検索データ取得(str選挙人台帳)
+                hante = .台帳検索データ取得(obj選挙人台帳)
 
                 Do Until hante = True
 
@@ -171,9 +171,9 @@ Public Class frm名簿データ参照
                         strTime = strTime & Now.ToString & " " & int選挙人台帳表示回数.ToString & " 行目表示 " & vbNewLine
                     End If
 
-                    一件表示(str名簿登録日, int選挙人台帳表示回数, str選挙人台帳)
+                    一件表示(str名簿登録日, int選挙人台帳表示回数, obj選挙人台帳)
 
-                    hante = .台帳検索データ取得(str選挙人台帳)
+                    hante = .台帳検索データ取得(obj選挙人台帳)
 
                 Loop
 
@@ -216,8 +216,8 @@ Public Class frm名簿データ参照
         End With
 
         '簿冊(区)
-        elt名簿(0, intRow).Value = obj選挙人台帳.投票区 & "-" & obj選挙人台帳.簿冊番号
-        elt名簿(0, intRow + 1).Value = obj選挙人台帳.頁番号 & "-" & obj選挙人台帳.行番号
+        elt名簿(col.簿冊, intRow).Value = obj選挙人台帳.投票区 & "-" & obj選挙人台帳.簿冊番号
+        elt名簿(col.簿冊, intRow + 1).Value = obj選挙人台帳.頁番号 & "-" & obj選挙人台帳.行番号
 
 
         elt名簿(col.カナ氏名, intRow).Value = obj選挙人台帳.カナ氏名

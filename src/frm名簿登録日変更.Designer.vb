@@ -2,7 +2,7 @@ Partial Class frm名簿登録日変更
 
     Public WithEvents cmd変更実行 As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents lblシステム名 As System.Windows.Forms.Label
+    Friend WithEvents lbl変更後名簿登録日 As System.Windows.Forms.Label
     Friend WithEvents dtp変更後名簿登録日 As System.Windows.Forms.DateTimePicker
     Friend WithEvents elt名簿登録日 As GrapeCity.Win.ElTabelle.Sheet
     Public WithEvents cmd戻る As System.Windows.Forms.Button
@@ -12,7 +12,7 @@ Partial Class frm名簿登録日変更
         Me.cmd戻る = New System.Windows.Forms.Button
         Me.cmd変更実行 = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
-        Me.lblシステム名 = New System.Windows.Forms.Label
+        Me.lbl変更後名簿登録日 = New System.Windows.Forms.Label
         Me.dtp変更後名簿登録日 = New System.Windows.Forms.DateTimePicker
         Me.elt名簿登録日 = New GrapeCity.Win.ElTabelle.Sheet
         CType(Me.elt名簿登録日, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -65,15 +65,15 @@ Partial Class frm名簿登録日変更
         Me.Label1.Text = "→"
         Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'lblシステム名
+        'lbl変更後名簿登録日
         '
-        Me.lblシステム名.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblシステム名.Location = New System.Drawing.Point(319, 163)
-        Me.lblシステム名.Name = "lblシステム名"
-        Me.lblシステム名.Size = New System.Drawing.Size(169, 26)
-        Me.lblシステム名.TabIndex = 109
-        Me.lblシステム名.Text = "変更後の名簿登録日"
-        Me.lblシステム名.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lbl変更後名簿登録日.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lbl変更後名簿登録日.Location = New System.Drawing.Point(319, 163)
+        Me.lbl変更後名簿登録日.Name = "lbl変更後名簿登録日"
+        Me.lbl変更後名簿登録日.Size = New System.Drawing.Size(169, 26)
+        Me.lbl変更後名簿登録日.TabIndex = 109
+        Me.lbl変更後名簿登録日.Text = "変更後の名簿登録日"
+        Me.lbl変更後名簿登録日.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'dtp変更後名簿登録日
         '
@@ -107,7 +107,7 @@ Partial Class frm名簿登録日変更
         Me.ClientSize = New System.Drawing.Size(641, 416)
         Me.Controls.Add(Me.elt名簿登録日)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.lblシステム名)
+        Me.Controls.Add(Me.lbl変更後名簿登録日)
         Me.Controls.Add(Me.dtp変更後名簿登録日)
         Me.Controls.Add(Me.cmd戻る)
         Me.Controls.Add(Me.cmd変更実行)

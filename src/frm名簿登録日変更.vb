@@ -42,7 +42,6 @@ Public Class frm名簿登録日変更
         Dim st名簿登録状況() As C選挙人台帳管理.st名簿登録状況 = Nothing
         Dim str一覧メッセージ As String = ""
         Dim l As Integer
-        Dim l1 As Integer
 
         st名簿登録状況 = Nothing
 
@@ -72,9 +71,8 @@ Public Class frm名簿登録日変更
                     Me.elt名簿登録日.MaxRows = (st名簿登録状況.Length)
 
                     For l = 0 To st名簿登録状況.GetUpperBound(0)
-                        l1 = l
-                        .Item(col.連番, l).Value = st名簿登録状況(l1).連番
-                        .Item(col.名簿登録日, l).Value = C日付.和暦変換(st名簿登録状況(l1).名簿登録日, "gy年M月d日")
+                        .Item(col.連番, l).Value = st名簿登録状況(l).連番
+                        .Item(col.名簿登録日, l).Value = C日付.和暦変換(st名簿登録状況(l).名簿登録日, "gy年M月d日")
                     Next l
 
                     .Redraw = True
