@@ -132,9 +132,9 @@ Public Class Cホストデータ管理
         ' Z2 and Z3 must match the codes that 取込項目登録 writes for the same flag.
         With mobj取込項目管理
             If bln新規用 Then
-                取込項目検索 = .項目名検索("Z2", "")
+                取込項目検索 = .項目名検索(C項目名管理.管理区分_ホスト取込項目新規用, "")
             Else
-                取込項目検索 = .項目名検索("Z3", "")
+                取込項目検索 = .項目名検索(C項目名管理.管理区分_ホスト取込項目異動用, "")
             End If
             If 取込項目検索 = False Then mstrエラー内容 = .エラー内容
         End With
@@ -183,9 +183,9 @@ Public Class Cホストデータ管理
         For i = 0 To obj取込項目.GetUpperBound(0)
             With objItem(i)
                 If bln新規用 Then
-                    .管理区分 = "Z2"
+                    .管理区分 = C項目名管理.管理区分_ホスト取込項目新規用
                 Else
-                    .管理区分 = "Z3"
+                    .管理区分 = C項目名管理.管理区分_ホスト取込項目異動用
                 End If
                 .キー１ = obj取込項目(i).項目CD
                 .キー２ = 設定_なし
@@ -231,7 +231,7 @@ Public Class Cホストデータ管理
 
         For i = 0 To 6
             With objItem(i)
-                .管理区分 = "Z1"
+                .管理区分 = C項目名管理.管理区分_ホスト取込設定
                 Select Case i
                     Case 0
                         .キー１ = mc取込設定_ホストデータファイル
@@ -280,7 +280,7 @@ Public Class Cホストデータ管理
         Dim intIndex As Integer
 
         With mobj取込設定管理
-            取込設定検索 = .項目名検索("Z1", "")
+            取込設定検索 = .項目名検索(C項目名管理.管理区分_ホスト取込設定, "")
             If 取込設定検索 = False Then
                 mstrエラー内容 = .エラー内容
             Else
@@ -326,7 +326,7 @@ Public Class Cホストデータ管理
         Dim objItem As New C項目名管理
 
         With objItem
-            日付形式データ検索実行 = .項目名検索("Z4", "")
+            日付形式データ検索実行 = .項目名検索(C項目名管理.管理区分_日付形式, "")
             If 日付形式データ検索実行 = False Then
                 mstrエラー内容 = .エラー内容
             Else

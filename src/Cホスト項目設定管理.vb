@@ -155,13 +155,13 @@ Friend Class Cホスト項目設定管理
     ''' </summary>
     Public ReadOnly Property Is初回登録フラグ取り込み() As Boolean
         Get
-            Is初回登録フラグ取り込み = Is取り込み項目設定("902")
+            Is初回登録フラグ取り込み = Is取り込み項目設定(C選挙人台帳管理.初回登録フラグ)
         End Get
     End Property
 
     Public ReadOnly Property Is頁番号取り込み() As Boolean
         Get
-            Is頁番号取り込み = Is取り込み項目設定("023")
+            Is頁番号取り込み = Is取り込み項目設定(C選挙人台帳管理.頁番号)
         End Get
     End Property
 
@@ -356,8 +356,8 @@ Friend Class Cホスト項目設定管理
             ' Reasons 13 and 12 are later chosen from the destination municipality code whenever
             ' either code 313 or 312 has no column of its own.
             mbln異動事由県内県外判定 = False
-            If Not Is取り込み項目設定("313") OrElse
-               Not Is取り込み項目設定("312") Then
+            If Not Is取り込み項目設定(C選挙人台帳管理.異動事由_県内転出) OrElse
+               Not Is取り込み項目設定(C選挙人台帳管理.異動事由_県外転出) Then
                 mbln異動事由県内県外判定 = True
             End If
         End If
@@ -373,7 +373,7 @@ Friend Class Cホスト項目設定管理
         Dim intI As Integer
         Dim intJ As Integer = -1
         Dim blnデータなし As Boolean = True
-        Dim int先頭 As Integer
+        Dim int幅 As Integer
 
         ReDim mint項目長配列(-1)
         ReDim mstr項目名配列(-1)
@@ -385,8 +385,8 @@ Friend Class Cホスト項目設定管理
                 intJ += 1
                 If enmファイル形式 = ファイル形式enum.固定長 Then
                     ReDim Preserve mint項目長配列(intJ)
-                    int先頭 = CInt(Me.m桁別設定情報(intI).詳細項目(0).str幅)
-                    Me.mint項目長配列(intJ) = int先頭
+                    int幅 = CInt(Me.m桁別設定情報(intI).詳細項目(0).str幅)
+                    Me.mint項目長配列(intJ) = int幅
                 End If
                 ReDim Preserve mstr項目名配列(intJ)
                 Me.mstr項目名配列(intJ) = Me.m桁別設定情報(intI).詳細項目(0).str項目名
@@ -397,7 +397,7 @@ Friend Class Cホスト項目設定管理
                 If enmファイル形式 = ファイル形式enum.固定長 Then
                     ' Skips the positions covered by this item's width. The overlap check in
                     ' 設定チェック guarantees they are empty.
-                    intI += int先頭 - 1
+                    intI += int幅 - 1
                 End If
             Else
                 If enmファイル形式 = ファイル形式enum.固定長 Then
@@ -444,7 +444,7 @@ Friend Class Cホスト項目設定管理
                                 ByRef bln強制登録可 As Boolean) As Boolean
         Dim intI As Integer
         Dim intJ As Integer
-        Dim int先頭 As Integer
+        Dim int幅 As Integer
         Dim str取込データ As String
         Dim str前半 As String
         Dim str後半 As String
@@ -473,12 +473,12 @@ Friend Class Cホスト項目設定管理
                     Case 0
                         .int詳細Index = -2
                     Case Else
-                        int先頭 = 0
+                        int幅 = 0
                         ' A missing, non-numeric or zero width means no truncation.
-                        Integer.TryParse(.詳細項目(0).str幅, int先頭)
-                        If int先頭 > 0 Then
-                            If .str取込値.Length > int先頭 Then
-                                .str取込値 = .str取込値.Substring(0, int先頭)
+                        Integer.TryParse(.詳細項目(0).str幅, int幅)
+                        If int幅 > 0 Then
+                            If .str取込値.Length > int幅 Then
+                                .str取込値 = .str取込値.Substring(0, int幅)
                             End If
                         End If
                         If .詳細項目(0).str属性 = mstr項目属性_異動事由 OrElse
@@ -522,7 +522,7 @@ Friend Class Cホスト項目設定管理
                         Else
                             If .詳細項目件数 = 1 Then
                                 .int詳細Index = 0
-                                If .詳細項目(0).str項目CD = "102" Then
+                                If .詳細項目(0).str項目CD = C選挙人台帳管理.現住所１ Then
                                     If オプション_住所１分割 Then
                                         str前半 = ""
                                         str後半 = ""
@@ -630,7 +630,7 @@ Friend Class Cホスト項目設定管理
                     obj項目別設定情報.int詳細Index = -1
                     obj項目別設定情報.strエラー.bln必須項目未設定 = True
                     必須項目未設定チェック = False
-                    If obj項目別設定情報.詳細項目(intK).str項目CD = "001" Then
+                    If obj項目別設定情報.詳細項目(intK).str項目CD = C選挙人台帳管理.個人番号 Then
                         bln強制登録可 = False
                     End If
                     Exit For
@@ -712,11 +712,11 @@ Friend Class Cホスト項目設定管理
             Case Else
                 Dim blnチェックOK As Boolean = True
                 If str型 = "z" Then
-                    Dim str全角鰓正文 As String = ""
+                    Dim str全角データ As String = ""
 
-                    If Not 全角データチェック(strデータ, str全角鰓正文) Then
+                    If Not 全角データチェック(strデータ, str全角データ) Then
                         '正文取り出し
-                        strデータ = str全角鰓正文
+                        strデータ = str全角データ
                         blnチェックOK = False
                         strエラー.bln全角項目半角あり = True
                     End If
@@ -808,14 +808,14 @@ Friend Class Cホスト項目設定管理
             ' StrConv lets full-width zeros count. A zero day or month becomes 01 before the main
             ' date is built. The fallback fixes the day at 01.
             If オプション_日付エラー修正 Then
-                Dim str人数 As String = StrConv(strPartDate(2), vbNarrow)
-                Dim str月日 As String = StrConv(strPartDate(1), vbNarrow)
-                If str人数 = "0" Or
-                    str人数 = "00" Then
+                Dim str日 As String = StrConv(strPartDate(2), vbNarrow)
+                Dim str月 As String = StrConv(strPartDate(1), vbNarrow)
+                If str日 = "0" Or
+                    str日 = "00" Then
                     strPartDate(2) = "01"
                 End If
-                If str月日 = "0" Or
-                    str月日 = "00" Then
+                If str月 = "0" Or
+                    str月 = "00" Then
                     strPartDate(1) = "01"
                 End If
                 str修正変換日 = strPartDate(0) & "/" & strPartDate(1) & "/" & "01"
@@ -887,13 +887,13 @@ Friend Class Cホスト項目設定管理
                             Dim str項目種別 As String = str項目CD.Substring(0, 1)
 
                             Select Case str項目CD
-                                Case "141"
+                                Case C選挙人台帳管理.異動日
                                     '異動日
                                     str異動日 = .str取込値
                                     int異動日Index = intI
                                 ' The string range catches item codes beginning with 3, such as
                                 ' 312 and 313. If several appear, the last one wins.
-                                Case "3" To "3zzzzz"     '選管異動事由
+                                Case C選挙人台帳管理.異動事由_最小コード To C選挙人台帳管理.異動事由_最大コード     '選管異動事由
                                     '異動事由が県内か否か判断を行う項目
                                     str異動事由 = .str取込値
                                     str訂正登録 = .項目詳細(.int詳細Index).str個別属性
@@ -901,9 +901,9 @@ Friend Class Cホスト項目設定管理
                                     '取込値代入
                                     取込データＤＢ登録用項目別保存(str項目CD, .str取込値)
 
-                                    If str項目CD = "102" Then
+                                    If str項目CD = C選挙人台帳管理.現住所１ Then
                                         If オプション_住所１分割 Then
-                                            取込データＤＢ登録用項目別保存("103", .項目詳細(0).str取込値)
+                                            取込データＤＢ登録用項目別保存(C選挙人台帳管理.現住所２, .項目詳細(0).str取込値)
                                         End If
                                     End If
                             End Select
@@ -926,15 +926,15 @@ Friend Class Cホスト項目設定管理
             ' empty or "000000" destination, or the own code, gives 13. Any other destination
             ' gives 12.
             If mbln異動事由県内県外判定 AndAlso
-               (str異動事由 = "313".Substring(1, 2) Or
-                str異動事由 = "312".Substring(1, 2)) Then
+               (str異動事由 = C選挙人台帳管理.異動事由_県内転出.Substring(1, 2) Or
+                str異動事由 = C選挙人台帳管理.異動事由_県外転出.Substring(1, 2)) Then
                 If mobj選挙人台帳.異動先自治体コード Is Nothing OrElse
                     mobj選挙人台帳.異動先自治体コード.Length = 0 OrElse
                     mobj選挙人台帳.異動先自治体コード.Replace("0", "").Length = 0 OrElse
                     mobj選挙人台帳.異動先自治体コード = mstr自治体コード Then
-                    str異動事由 = "313".Substring(1, 2)
+                    str異動事由 = C選挙人台帳管理.異動事由_県内転出.Substring(1, 2)
                 Else
-                    str異動事由 = "312".Substring(1, 2)
+                    str異動事由 = C選挙人台帳管理.異動事由_県外転出.Substring(1, 2)
                 End If
             End If
 
@@ -966,63 +966,63 @@ Friend Class Cホスト項目設定管理
     Private Sub 取込データＤＢ登録用項目別保存(ByVal str項目CD As String,
                                     ByVal str取込値 As String)
         Select Case str項目CD
-            Case "001"
+            Case C選挙人台帳管理.個人番号
                 mobj選挙人台帳.個人番号 = str取込値
-            Case "002"
+            Case C選挙人台帳管理.区コード
                 mobj選挙人台帳.区コード = str取込値
-            Case "021"
+            Case C選挙人台帳管理.投票区
                 mobj選挙人台帳.投票区 = str取込値
-            Case "022"
+            Case C選挙人台帳管理.簿冊番号
                 mobj選挙人台帳.簿冊番号 = str取込値
-            Case "023"
+            Case C選挙人台帳管理.頁番号
                 mobj選挙人台帳.頁番号 = str取込値
-            Case "024"
+            Case C選挙人台帳管理.行番号
                 mobj選挙人台帳.行番号 = str取込値
-            Case "041"
+            Case C選挙人台帳管理.性別
                 mobj選挙人台帳.性別 = str取込値
-            Case "042"
+            Case C選挙人台帳管理.カナ氏名
                 mobj選挙人台帳.カナ氏名 = str取込値
-            Case "043"
+            Case C選挙人台帳管理.漢字氏名
                 mobj選挙人台帳.漢字氏名 = str取込値
-            Case "044"
+            Case C選挙人台帳管理.生年月日
                 mobj選挙人台帳.生年月日 = str取込値
-            Case "081"
+            Case C選挙人台帳管理.自治体コード
                 mobj選挙人台帳.自治体コード = str取込値
-            Case "082"
+            Case C選挙人台帳管理.町丁字コード
                 mobj選挙人台帳.町丁字コード = str取込値
-            Case "083"
+            Case C選挙人台帳管理.町丁字名
                 mobj選挙人台帳.町丁字名 = str取込値
-            Case "101"
+            Case C選挙人台帳管理.現住所郵便番号
                 mobj選挙人台帳.現住所郵便番号 = str取込値
-            Case "102"
+            Case C選挙人台帳管理.現住所１
                 mobj選挙人台帳.現住所１ = str取込値
-            Case "103"
+            Case C選挙人台帳管理.現住所２
                 mobj選挙人台帳.現住所２ = str取込値
-            Case "104"
+            Case C選挙人台帳管理.現住所_番地
                 mobj選挙人台帳.現住所_番地 = str取込値
-            Case "105"
+            Case C選挙人台帳管理.現住所_号
                 mobj選挙人台帳.現住所_号 = str取込値
-            Case "106"
+            Case C選挙人台帳管理.現住所_枝番
                 mobj選挙人台帳.現住所_枝番 = str取込値
-            Case "121"
+            Case C選挙人台帳管理.転入届出日
                 mobj選挙人台帳.転入届出日 = str取込値
-            Case "201"
+            Case C選挙人台帳管理.属性
                 mobj選挙人台帳.属性 = str取込値
-            Case "221"
+            Case C選挙人台帳管理.異動先自治体コード
                 mobj選挙人台帳.異動先自治体コード = str取込値
-            Case "222"
+            Case C選挙人台帳管理.異動先郵便番号
                 mobj選挙人台帳.異動先郵便番号 = str取込値
-            Case "223"
+            Case C選挙人台帳管理.異動先住所１
                 mobj選挙人台帳.異動先住所１ = str取込値
-            Case "224"
+            Case C選挙人台帳管理.異動先住所２
                 mobj選挙人台帳.異動先住所２ = str取込値
-            Case "061"
+            Case C選挙人台帳管理.世帯コード
                 mobj選挙人台帳.世帯コード = str取込値
-            Case "062"
+            Case C選挙人台帳管理.続柄コード
                 mobj選挙人台帳.続柄コード = str取込値
-            Case "901"
+            Case C選挙人台帳管理.ＤＶフラグ
                 mobj選挙人台帳.ＤＶフラグ = str取込値
-            Case "902"
+            Case C選挙人台帳管理.初回登録フラグ
                 mobj選挙人台帳.初回登録フラグ = str取込値
         End Select
     End Sub
@@ -1037,7 +1037,7 @@ Friend Class Cホスト項目設定管理
             '■性別
             With mobj項目名管理_性別
 
-                項目名データ検索実行 = .項目名検索("01", "")
+                項目名データ検索実行 = .項目名検索(C項目名管理.管理区分_性別, "")
 
                 If 項目名データ検索実行 = False Then
                     mstrエラー内容 = .エラー内容
@@ -1047,7 +1047,7 @@ Friend Class Cホスト項目設定管理
         If 項目名データ検索実行 = True Then
             '■続柄
             With mobj項目名管理_続柄
-                項目名データ検索実行 = .項目名検索("02", "")
+                項目名データ検索実行 = .項目名検索(C項目名管理.管理区分_続柄, "")
                 If 項目名データ検索実行 = False Then
                     mstrエラー内容 = .エラー内容
                 End If
@@ -1056,7 +1056,7 @@ Friend Class Cホスト項目設定管理
         If 項目名データ検索実行 = True Then
             '■選挙人属性
             With mobj項目名管理_選挙人属性
-                項目名データ検索実行 = .項目名検索("03", "")
+                項目名データ検索実行 = .項目名検索(C項目名管理.管理区分_選挙人属性, "")
                 If 項目名データ検索実行 = False Then
                     mstrエラー内容 = .エラー内容
                 End If
@@ -1065,7 +1065,7 @@ Friend Class Cホスト項目設定管理
         If 項目名データ検索実行 = True Then
             '■異動事由
             With mobj項目名管理_異動事由
-                項目名データ検索実行 = .項目名検索("10", "")
+                項目名データ検索実行 = .項目名検索(C項目名管理.管理区分_異動事由, "")
                 If 項目名データ検索実行 = False Then
                     mstrエラー内容 = .エラー内容
                 End If
@@ -1074,7 +1074,7 @@ Friend Class Cホスト項目設定管理
         If 項目名データ検索実行 = True Then
             '■投票区
             With mobj項目名管理_投票区
-                項目名データ検索実行 = .項目名検索("21", "")
+                項目名データ検索実行 = .項目名検索(C項目名管理.管理区分_投票区, "")
                 If 項目名データ検索実行 = False Then
                     mstrエラー内容 = .エラー内容
                 End If
@@ -1084,7 +1084,7 @@ Friend Class Cホスト項目設定管理
         If 項目名データ検索実行 = True Then
             '■町丁目
             With mobj項目名管理_町丁目
-                項目名データ検索実行 = .項目名検索("22", "")
+                項目名データ検索実行 = .項目名検索(C項目名管理.管理区分_町丁目, "")
                 If 項目名データ検索実行 = False Then
                     mstrエラー内容 = .エラー内容
                 End If
@@ -1093,7 +1093,7 @@ Friend Class Cホスト項目設定管理
         If 項目名データ検索実行 = True Then
             '■和暦元号
             With mobj項目名管理_和暦元号
-                項目名データ検索実行 = .項目名検索("Z9", "")
+                項目名データ検索実行 = .項目名検索(C項目名管理.管理区分_和暦元号, "")
                 If 項目名データ検索実行 = False Then
                     mstrエラー内容 = .エラー内容
                 Else
@@ -1106,7 +1106,7 @@ Friend Class Cホスト項目設定管理
         If 項目名データ検索実行 = True Then
             '■自治体
             With mobj項目名管理_自治体
-                項目名データ検索実行 = .項目名検索("43", "")
+                項目名データ検索実行 = .項目名検索(C項目名管理.管理区分_自治体, "")
                 If 項目名データ検索実行 = False Then
                     mstrエラー内容 = .エラー内容
                 Else
@@ -1124,17 +1124,17 @@ Friend Class Cホスト項目設定管理
         Dim str登録コード As String = ""
 
         Select Case str種別コード
-            Case "01"  '性別
+            Case C項目名管理.管理区分_性別  '性別
                 obj項目名管理 = Me.mobj項目名管理_性別
-            Case "02"  '続柄
+            Case C項目名管理.管理区分_続柄  '続柄
                 obj項目名管理 = Me.mobj項目名管理_続柄
-            Case "03"  '選挙人属性
+            Case C項目名管理.管理区分_選挙人属性  '選挙人属性
                 obj項目名管理 = Me.mobj項目名管理_選挙人属性
-            Case "10"  '異動事由
+            Case C項目名管理.管理区分_異動事由  '異動事由
                 obj項目名管理 = Me.mobj項目名管理_異動事由
-            Case "21"  '投票区
+            Case C項目名管理.管理区分_投票区  '投票区
                 obj項目名管理 = Me.mobj項目名管理_投票区
-            Case "22"  '町丁目
+            Case C項目名管理.管理区分_町丁目  '町丁目
                 obj項目名管理 = Me.mobj項目名管理_町丁目
         End Select
         With obj項目名管理

@@ -484,7 +484,7 @@ Public Class C閲覧ログ管理
                     .閲覧範囲選択区分 = CDB.NullToSpace(mobjRecordSet.Fields("閲覧範囲選択区分").Value).ToString
                     ' Kind "1" takes the voting district name. Any other value, including blank,
                     ' takes the town area name.
-                    If obj閲覧範囲情報(i).閲覧範囲選択区分 = "1" Then
+                    If obj閲覧範囲情報(i).閲覧範囲選択区分 = C閲覧申出管理.閲覧範囲選択区分_投票区 Then
                         .閲覧範囲名 = CDB.NullToSpace(mobjRecordSet.Fields("閲覧範囲名_投票区").Value).ToString
                     Else
                         .閲覧範囲名 = CDB.NullToSpace(mobjRecordSet.Fields("閲覧範囲名_町丁目").Value).ToString
