@@ -410,7 +410,7 @@ Public Class C選挙人台帳管理
         strSql &= " WHERE"
         strSql &= "  d_kojin = " & SqlString(str個人番号)
 
-        blnリターン = SQL実行(strSql.ToString, 30)
+        blnリターン = SQL実行(strSql, 30)
         Return blnリターン
 
     End Function
@@ -947,7 +947,7 @@ Public Class C選挙人台帳管理
             Dim obj名簿登録状況 As New st名簿登録状況
             ' The value written to j_del is "1", which every E_SENJYO query in this class treats
             ' as deleted.
-            obj名簿登録状況.削除フラグ = C選挙人台帳管理.登録区分_定時登録
+            obj名簿登録状況.削除フラグ = "1"
             blnリターン = 台帳登録状況更新(str台帳ＤＢ番号, obj名簿登録状況)
             If blnリターン = True Then
                 obj名簿管理 = New C名簿管理
@@ -1264,38 +1264,38 @@ Public Class C選挙人台帳管理
         mstr処理時間 &= Now.ToString & " データ抽出 終了" & vbCrLf
         If blnリターン = True Then
             '更新キーの収集
-            Dim sta二次把握各行番号 As New List(Of st更新キー)
-            Dim sta二次把握各行番号要素 As st更新キー
+            Dim obj更新キー一覧 As New List(Of st更新キー)
+            Dim obj更新キー As st更新キー
             With mobjRecordSet
                 Do Until .EOF
-                    sta二次把握各行番号要素.str個人番号 = NullToSpace(.Fields("d_kojin").Value).ToString
-                    sta二次把握各行番号要素.str投票区 = NullToSpace(.Fields("d_tou").Value).ToString
-                    sta二次把握各行番号要素.str簿冊番号 = NullToSpace(.Fields("d_bo").Value).ToString
+                    obj更新キー.str個人番号 = NullToSpace(.Fields("d_kojin").Value).ToString
+                    obj更新キー.str投票区 = NullToSpace(.Fields("d_tou").Value).ToString
+                    obj更新キー.str簿冊番号 = NullToSpace(.Fields("d_bo").Value).ToString
                     Select Case int行番号
                         Case 2  '連番ソート
                         Case Else
-                            sta二次把握各行番号要素.str町丁目 = NullToSpace(.Fields("d_maticd").Value).ToString
+                            obj更新キー.str町丁目 = NullToSpace(.Fields("d_maticd").Value).ToString
                     End Select
-                    sta二次把握各行番号.Add(sta二次把握各行番号要素)
+                    obj更新キー一覧.Add(obj更新キー)
                     .MoveNext()
                 Loop
                 .Close()
             End With
             mstr処理時間 &= Now.ToString & " データ配列保存 終了" & vbCrLf
             intレコード数 = 0
-            For Each sta二次把握各行番号要素 In sta二次把握各行番号
+            For Each obj更新キー In obj更新キー一覧
                 intレコード数 = intレコード数 + 1
                 If intレコード数 Mod 1000 = 1 Then
                     mstr処理時間 &= Now.ToString & " " & intレコード数.ToString & " 行目登録開始" & vbCrLf
                 End If
 
-                str個人番号 = sta二次把握各行番号要素.str個人番号
-                str投票区 = sta二次把握各行番号要素.str投票区
-                str簿冊番号 = sta二次把握各行番号要素.str簿冊番号
+                str個人番号 = obj更新キー.str個人番号
+                str投票区 = obj更新キー.str投票区
+                str簿冊番号 = obj更新キー.str簿冊番号
                 Select Case int行番号
                     Case 2  '連番ソート
                     Case Else
-                        str町丁字コード = sta二次把握各行番号要素.str町丁目
+                        str町丁字コード = obj更新キー.str町丁目
                 End Select
 
                 ' Same break rules as the single-pass version above.

@@ -64,10 +64,6 @@ Public Class C項目名管理
 
     Const ヘッダーＩＤ_共通 As String = "00"
     Const ヘッダーＩＤ_名簿閲覧 As String = "50"   '名簿閲覧のヘッダーＩＤは"50"で固定
-    ''' <summary>
-    ''' This value is passed as the header ID (c_hd) by every search, insert, update and delete
-    ''' here. 項目種別名検索 is the one place it is used as c_id, under header 管理区分_共通.
-    ''' </summary>
     Const 管理区分_名簿閲覧 As String = "50"       '名簿閲覧の管理区分は"50"で固定
     Const 管理区分_共通 As String = "00"
 
@@ -89,11 +85,11 @@ Public Class C項目名管理
     Friend Function 項目名検索(ByVal str管理区分 As String, Optional ByVal str管理区分詳細 As String = "") As Boolean
         ' Reads header 50 rows for the given c_id. 管理区分詳細 narrows the result only when it is one
         ' of the 異動事由 detail codes.
-        Return 項目名検索実行(管理区分_名簿閲覧, str管理区分, str管理区分詳細:=str管理区分詳細)
+        Return 項目名検索実行(ヘッダーＩＤ_名簿閲覧, str管理区分, str管理区分詳細:=str管理区分詳細)
     End Function
     Friend Function 項目種別名検索() As Boolean
         ' Reads the item-type list: header 00, c_id 50, limited to c_skey "1".
-        Return 項目名検索実行(管理区分_共通, 管理区分_名簿閲覧, strキー２:="1")
+        Return 項目名検索実行(ヘッダーＩＤ_共通, 管理区分_名簿閲覧, strキー２:="1")
     End Function
     ''' <summary>
     ''' Builds the SELECT on SENCOM, replaces the cached rows with the result and returns what データ抽出
@@ -186,21 +182,20 @@ Public Class C項目名管理
         ' goes to index 0.
         Dim iMaxIndex As Integer = UBound(obj項目名) + 1
         ReDim Preserve obj項目名(iMaxIndex)
-        Dim iIndex As Integer = iMaxIndex
-        obj項目名(iIndex).ヘッダーID = CDB.NullToSpace(objRS.Fields("ヘッダーID").Value).ToString
-        obj項目名(iIndex).管理区分 = CDB.NullToSpace(objRS.Fields("管理区分").Value).ToString
-        obj項目名(iIndex).キー１ = CDB.NullToSpace(objRS.Fields("キー１").Value).ToString
-        obj項目名(iIndex).キー２ = CDB.NullToSpace(objRS.Fields("キー２").Value).ToString
-        obj項目名(iIndex).キー３ = CDB.NullToSpace(objRS.Fields("キー３").Value).ToString
-        obj項目名(iIndex).翻訳１ = CDB.NullToSpace(objRS.Fields("翻訳１").Value).ToString
-        obj項目名(iIndex).翻訳２ = CDB.NullToSpace(objRS.Fields("翻訳２").Value).ToString
-        obj項目名(iIndex).翻訳３ = CDB.NullToSpace(objRS.Fields("翻訳３").Value).ToString
-        obj項目名(iIndex).サブアイテム１ = CDB.NullToSpace(objRS.Fields("サブアイテム１").Value).ToString
-        obj項目名(iIndex).サブアイテム２ = CDB.NullToSpace(objRS.Fields("サブアイテム２").Value).ToString
-        obj項目名(iIndex).サブアイテム３ = CDB.NullToSpace(objRS.Fields("サブアイテム３").Value).ToString
-        obj項目名(iIndex).サブアイテム４ = CDB.NullToSpace(objRS.Fields("サブアイテム４").Value).ToString
-        obj項目名(iIndex).サブアイテム５ = CDB.NullToSpace(objRS.Fields("サブアイテム５").Value).ToString
-        obj項目名(iIndex).サブアイテム６ = CDB.NullToSpace(objRS.Fields("サブアイテム６").Value).ToString
+        obj項目名(iMaxIndex).ヘッダーID = CDB.NullToSpace(objRS.Fields("ヘッダーID").Value).ToString
+        obj項目名(iMaxIndex).管理区分 = CDB.NullToSpace(objRS.Fields("管理区分").Value).ToString
+        obj項目名(iMaxIndex).キー１ = CDB.NullToSpace(objRS.Fields("キー１").Value).ToString
+        obj項目名(iMaxIndex).キー２ = CDB.NullToSpace(objRS.Fields("キー２").Value).ToString
+        obj項目名(iMaxIndex).キー３ = CDB.NullToSpace(objRS.Fields("キー３").Value).ToString
+        obj項目名(iMaxIndex).翻訳１ = CDB.NullToSpace(objRS.Fields("翻訳１").Value).ToString
+        obj項目名(iMaxIndex).翻訳２ = CDB.NullToSpace(objRS.Fields("翻訳２").Value).ToString
+        obj項目名(iMaxIndex).翻訳３ = CDB.NullToSpace(objRS.Fields("翻訳３").Value).ToString
+        obj項目名(iMaxIndex).サブアイテム１ = CDB.NullToSpace(objRS.Fields("サブアイテム１").Value).ToString
+        obj項目名(iMaxIndex).サブアイテム２ = CDB.NullToSpace(objRS.Fields("サブアイテム２").Value).ToString
+        obj項目名(iMaxIndex).サブアイテム３ = CDB.NullToSpace(objRS.Fields("サブアイテム３").Value).ToString
+        obj項目名(iMaxIndex).サブアイテム４ = CDB.NullToSpace(objRS.Fields("サブアイテム４").Value).ToString
+        obj項目名(iMaxIndex).サブアイテム５ = CDB.NullToSpace(objRS.Fields("サブアイテム５").Value).ToString
+        obj項目名(iMaxIndex).サブアイテム６ = CDB.NullToSpace(objRS.Fields("サブアイテム６").Value).ToString
     End Sub
 
 
@@ -247,11 +242,11 @@ Public Class C項目名管理
         With gobjDB
             .DbBeginTrans()
             ' No key is given, so rows that are absent from obj項目名 are removed, not kept.
-            blnRtn = 項目名データ削除(管理区分_名簿閲覧, obj項目名(0).管理区分)
+            blnRtn = 項目名データ削除(ヘッダーＩＤ_名簿閲覧, obj項目名(0).管理区分)
             If blnRtn Then
                 For i = 0 To obj項目名.GetUpperBound(0)
                     ' Every element is written under element 0's 管理区分, whatever its own value.
-                    blnRtn = 項目名データ登録(管理区分_名簿閲覧, obj項目名(0).管理区分, obj項目名(i))
+                    blnRtn = 項目名データ登録(ヘッダーＩＤ_名簿閲覧, obj項目名(0).管理区分, obj項目名(i))
                     If Not blnRtn Then
                         Exit For
                     End If
@@ -277,7 +272,7 @@ Public Class C項目名管理
         With gobjDB
             .DbBeginTrans()
             For i = 0 To obj項目名.GetUpperBound(0)
-                blnRtn = 項目名データ更新(管理区分_名簿閲覧, obj項目名(0).管理区分, obj項目名(i))
+                blnRtn = 項目名データ更新(ヘッダーＩＤ_名簿閲覧, obj項目名(0).管理区分, obj項目名(i))
                 If Not blnRtn Then
                     Exit For
                 End If
