@@ -100,7 +100,7 @@ Public Class CDB
             mstrエラー内容 = ex.Message
             ' The failing SQL is appended after a line break so the message shows which statement
             ' failed.
-            mstrエラー内容 += Chr(13) & Chr(10) & strSql
+            mstrエラー内容 += vbCrLf & strSql
             objRecordSet = Nothing
             bln成功 = False
         End Try

@@ -180,7 +180,7 @@ Public Class CIni情報
     End Function
 
     Private Function WritePrivateIni(ByVal pIniFile As String, ByVal pSection As String, ByVal pEntry As String, ByVal pValue As String) As Integer
-        WritePrivateIni = WritePrivateProfileString(pSection, pEntry, CStr(pValue), pIniFile)
+        WritePrivateIni = WritePrivateProfileString(pSection, pEntry, pValue, pIniFile)
     End Function
 
     Sub New()

@@ -24,7 +24,7 @@ Public Class Cエクセルアプリ
         Dim xlBooks As Excel.Workbooks
         Dim xlSheet As Excel.Worksheet
         Dim xlSheets As Excel.Sheets
-        Dim pX As Double
+        Dim dblTop As Double
 
         Dim blnRet As Boolean = False
 
@@ -35,7 +35,7 @@ Public Class Cエクセルアプリ
             If bln画面表示制御 Then
                 With xlApp
                     .WindowState = Excel.XlWindowState.xlNormal
-                    pX = .Top
+                    dblTop = .Top
                     ' Setting Top to minus the height places the window above the screen while the
                     ' file opens. The original Top is restored after Visible is set to False.
                     .Top = .Height * -1
@@ -49,7 +49,7 @@ Public Class Cエクセルアプリ
             If bln画面表示制御 Then
                 With xlApp
                     .Visible = False
-                    .Top = pX
+                    .Top = dblTop
                 End With
             End If
             If blnプレビュー Then

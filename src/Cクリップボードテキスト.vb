@@ -1,8 +1,8 @@
 ' Windowsクリップボードから
 ' データを取得するためのクラスです
 ''' <summary>
-''' Splits clipboard text into rows at CRLF and into cells at tabs. Only the most recently used row
-''' is kept split.
+''' Splits clipboard text into rows at line ends (CRLF or LF) and into cells at tabs. Only the most
+''' recently used row is kept split.
 ''' </summary>
 Public Class Cクリップボードテキスト
 

@@ -75,7 +75,7 @@ Friend Class C帳票_公示用
             .Cell("**公示日").Str = stt印刷ヘッダーデータ.str公示日
             ' Reads the row height of the template detail row, before any detail rows are
             ' inserted.
-            Dim SZ1 As Size = .GetVarNamePos(Me.セル_明細データ先頭行, 0) '現在の行高さを求める
+            Dim SZ1 As Size = .GetVarNamePos(セル_明細データ先頭行, 0) '現在の行高さを求める
             mdbl行高さ = .Pos(SZ1.Width, SZ1.Height).RowHeight2   '行の高さ読込ませる
         End With
     End Sub

@@ -137,8 +137,8 @@ Friend Class C帳票_名簿閲覧状況一覧表
         objXlsC.Cell("**公表件数").Str = stt印刷ヘッダーデータ.str公表件数
 
         '罫線の制御などに使う「１行の高さ」を求める
-        Dim intSize As Size = objXlsC.GetVarNamePos(セル_明細データ先頭行, 0)
-        mdbl行高さ = objXlsC.Pos(intSize.Width, intSize.Height).RowHeight2
+        Dim sz As Size = objXlsC.GetVarNamePos(セル_明細データ先頭行, 0)
+        mdbl行高さ = objXlsC.Pos(sz.Width, sz.Height).RowHeight2
     End Sub
 
     ''' <summary>

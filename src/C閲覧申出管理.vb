@@ -337,7 +337,7 @@ Public Class C閲覧申出管理
                     obj閲覧申出.申請連番 = (lng連番 + 1).ToString()
                 End If
             Else
-                ' On this path blnOK still holds the result of the delete at 295. A failed delete
+                ' On this path blnOK still holds the result of the delete above. A failed delete
                 ' therefore stops the insert and rolls back.
                 obj閲覧申出.申請連番 = obj閲覧申出更新前.申請連番
 
@@ -364,7 +364,7 @@ Public Class C閲覧申出管理
 
 
                 If blnOK Then
-                    ' Ranges are inserted only when bln閲覧範囲登録 is True. The delete at 295 has
+                    ' Ranges are inserted only when bln閲覧範囲登録 is True. The delete above has
                     ' already removed the old range rows either way.
                     If bln閲覧範囲登録 Then
                         If IsNothing(obj閲覧申出.閲覧範囲_投票区) = False Then
@@ -563,7 +563,7 @@ Public Class C閲覧申出管理
             ' When no request exists for the date, MAX returns NULL. NullToSpace then gives text
             ' that does not parse, so the number falls back to 0 and the first request of a day
             ' gets 1.
-            If int申請連番.TryParse(str連番, int申請連番) = False Then
+            If Integer.TryParse(str連番, int申請連番) = False Then
                 int申請連番 = 0
             End If
 

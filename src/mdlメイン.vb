@@ -18,23 +18,23 @@ Module mdlメイン
     Friend Function 年齢計算(ByVal str基準日 As String, ByVal str生年月日 As String) As Integer
         Dim dt基準日 As Date
         Dim dt生年月日 As Date
-        Dim int As Integer = 0
+        Dim int年齢 As Integer = 0
 
         ' Returns 0 when either date fails to parse or the base year is not after the birth year.
         ' Birth on day 15 of month 6 with base on day 14 of month 6 eight years later gives 8 - 1
         ' = 7.
         If (C日付.TryParse(str基準日, dt基準日)) AndAlso (C日付.TryParse(str生年月日, dt生年月日)) Then
             If dt基準日.Year > dt生年月日.Year Then
-                int = dt基準日.Year - dt生年月日.Year
+                int年齢 = dt基準日.Year - dt生年月日.Year
                 If dt基準日.Month < dt生年月日.Month Then
-                    int = int - 1
+                    int年齢 = int年齢 - 1
                 ElseIf (dt基準日.Month = dt生年月日.Month) AndAlso (dt基準日.Day < dt生年月日.Day) Then
-                    int = int - 1
+                    int年齢 = int年齢 - 1
                 End If
             End If
         End If
 
-        Return int
+        Return int年齢
     End Function
     <STAThread()> _
     Sub Main()

@@ -1,5 +1,5 @@
 ' Stands in for SQL Server Management Objects (Microsoft.SqlServer.Management.Smo and .Common), with
-' only the members src/CDB__.vb (CＤＢ復元) calls. It works on the same PostgreSQL as the ADODB
+' only the members src/CＤＢ復元.vb (CＤＢ復元) calls. It works on the same PostgreSQL as the ADODB
 ' stand-in, on its own Npgsql connection built from the ServerConnection's login: a SQL Server
 ' database is a schema of the login's database. A "backup" file is a plain SQL script that creates
 ' a ledger's tables and views; restoring it runs the script in a new schema named Restore.Database.
