@@ -16,7 +16,7 @@ Public Class 使用者閲覧詳細ログTests
         行
     End Enum
 
-    Private ReadOnly mstrログフォルダ As String = IO.Path.Combine(IO.Path.GetTempPath, "h3詳細ログ" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly mstrログフォルダ As String = IO.Path.Combine(IO.Path.GetTempPath, "使用者閲覧詳細ログTests_" & Guid.NewGuid.ToString("N"))
 
     Public Sub New()
         ログイン("admin")

@@ -14,8 +14,8 @@ Public Class 表示範囲選択Tests
     <Fact>
     Public Sub 一覧の高さに入りきらない範囲は次の列の組に続け全て選択で全部を返す()
         Dim obj項目名管理 As New C項目名管理
-        Assert.True(obj項目名管理.項目名検索("22", ""), obj項目名管理.エラー内容)
-        Using frm As New frm表示範囲選択 With {.閲覧範囲選択区分 = "2", .入力可 = True}
+        Assert.True(obj項目名管理.項目名検索(C項目名管理.管理区分_町丁目, ""), obj項目名管理.エラー内容)
+        Using frm As New frm表示範囲選択 With {.閲覧範囲選択区分 = C閲覧申出管理.閲覧範囲選択区分_町丁目, .入力可 = True}
             表示(frm)
             With frm.elt表示範囲
                 '一覧の行数で折り返し、次の組は範囲名だけを見せる
