@@ -29,17 +29,17 @@ Public Class C日付
     ''' <remarks></remarks>
     Public Shared Function 和暦変換(ByVal dat日付 As Object _
                                , Optional ByVal strFormat As String = 書式_和暦年月日) As String
-        Dim jpCalendar As CultureInfo = New CultureInfo("ja-JP")
-        jpCalendar.DateTimeFormat.Calendar = New JapaneseCalendar()
+        Dim jpCulture As CultureInfo = New CultureInfo("ja-JP")
+        jpCulture.DateTimeFormat.Calendar = New JapaneseCalendar()
         ' 既定の書式（""）の日付部分は元号付き（Mono は和暦にしても西暦の書式のままで、元号が落ちる）
-        jpCalendar.DateTimeFormat.ShortDatePattern = "gg y/M/d"
+        jpCulture.DateTimeFormat.ShortDatePattern = "gg y/M/d"
 
         If IsDate(dat日付) Then
             ' If formatting with the Japanese calendar fails, for example for a date outside its
             ' supported range, control jumps to ERR_NextLine and the date is printed as yyyy/MM/dd
             ' instead.
             On Error GoTo ERR_NextLine
-            Return CDate(dat日付).ToString(strFormat, jpCalendar)
+            Return CDate(dat日付).ToString(strFormat, jpCulture)
         Else
             ' A value that is not a date comes back as its own text; Nothing would throw here.
             Return dat日付.ToString
