@@ -74,7 +74,7 @@ Public Class frm表示範囲選択
         Dim obj台帳管理 As C選挙人台帳管理
         Dim strDB名 As String
         Dim strメッセージ As String
-        Dim objst As C項目名管理.st項目名
+        Dim obj項目名 As C項目名管理.st項目名
         Dim intCol As Integer
         Dim intCnt As Integer
         Dim i As Integer
@@ -161,14 +161,14 @@ Public Class frm表示範囲選択
                 Else
                     intRow = intRow + 1
                 End If
-                objst = mobj項目名管理.項目名(intCnt)
-                Me.elt表示範囲.Item(intCol + col.範囲CD, intRow).Value = objst.キー１
+                obj項目名 = mobj項目名管理.項目名(intCnt)
+                Me.elt表示範囲.Item(intCol + col.範囲CD, intRow).Value = obj項目名.キー１
                 Me.elt表示範囲.Item(intCol + col.選択状態, intRow).Text = ""  '初期化
                 If IsNothing(obj閲覧範囲情報) = False Then
                     For i = 0 To obj閲覧範囲情報.GetUpperBound(0)
                         ' Earlier choices are matched by code against the latest register. A code
                         ' that is no longer there is not shown, so it is dropped on the next 選択終了.
-                        If objst.キー１ = obj閲覧範囲情報(i).閲覧範囲CD Then
+                        If obj項目名.キー１ = obj閲覧範囲情報(i).閲覧範囲CD Then
                             Me.elt表示範囲.Item(intCol + col.選択状態, intRow).Text = Me.mstr選択状態
                             Me.elt表示範囲.Item(intCol + col.範囲名, intRow).BackColor = 選択背景色
                             Exit For
@@ -178,7 +178,7 @@ Public Class frm表示範囲選択
                 End If
 
 
-                Me.elt表示範囲.Item(intCol + col.範囲名, intRow).Value = objst.翻訳１
+                Me.elt表示範囲.Item(intCol + col.範囲名, intRow).Value = obj項目名.翻訳１
 
             Next
 
